@@ -1,0 +1,53 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents MMIFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMIView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMIEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMIHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMClose As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMInp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MMChangePassWD As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MMQuet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMRelShow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMManual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMVersion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MMOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbNewData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbPrint As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents MI_ExcelMain As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MI_ExcelRel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbShowRel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbAddRel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbShowFile As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbAddFile As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbUpdate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents panWBase As System.Windows.Forms.Panel
+    Friend WithEvents pnlBunrui As System.Windows.Forms.Panel
+    Friend WithEvents treBunrui As System.Windows.Forms.TreeView
+    Friend WithEvents cmbBunrui As System.Windows.Forms.ComboBox
+    Friend WithEvents panBunrui As System.Windows.Forms.Panel
+    Friend WithEvents btnBunruiUpdate As System.Windows.Forms.Button
+    Friend WithEvents btnBunruiEdit As System.Windows.Forms.Button
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents Splitter3 As System.Windows.Forms.Splitter
+    Friend WithEvents tgRel As JalviRel.ucTableGrid
+    Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
+    Friend WithEvents tgMain As JalviRel.ucTableGrid
+    Friend WithEvents tlMsg As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ucFile As JalviRel.ucWBFileList
+    Friend WithEvents CMenuMain As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+End Class

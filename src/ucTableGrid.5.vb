@@ -1,0 +1,345 @@
+Imports System.Data.OleDb
+Imports GrapeCity.Win.ElTabelle
+
+Partial Public Class ucTableGrid
+    Inherits System.Windows.Forms.UserControl
+
+    Private Sub ChangeFindList(ByVal iCol As Integer, ByVal iRow As Integer)
+        Try
+            Dim iObj As Integer
+            Dim metSuption As New Editors.SuperiorComboEditor
+            Dim OpKind As New Editors.SuperiorComboEditor
+            Dim ValList As New Editors.SuperiorComboEditor
+            Dim Add_Del As Boolean = False
+
+            Dim iFType As cDBstr.FTYPE
+            Dim iOp As Integer
+            Dim iID As Integer
+            Dim arryOp() As String
+            Dim arryOpVal() As Integer
+
+            Dim lvkey As String
+            Dim sFc As String
+
+            If iCol = 0 Then
+                elsFind.Redraw = False
+
+                elsFind.CellRange = New Range(1, iRow, 11, iRow, RangeStyle.Value)
+                elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
+                elsFind.CellEnabled = False
+                Dim incll As New Editors.TextEditor
+                elsFind.CellEditor = incll
+                Dim palet As Position = elsFind.ActivePosition
+                elsFind.ActivePosition = New Position(0, iRow)
+
+                lvkey = elsFind.ActiveCell.Value
+
+                If CDbl(lvkey) > 0 Then
+                    elsFind.CellPosition = New Position(iCol, iRow)
+                    ValList = CType(elsFind.CellEditor, Editors.SuperiorComboEditor)
+                    sFc = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Value
+                    iFType = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Image
+
+                    ReDim arryOp(0)
+                    arryOp(0) = ""
+                    ReDim arryOpVal(0)
+                    arryOpVal(0) = -1
+
+                    Select Case iFType
+                        Case cDBstr.FTYPE.TStr
+                            ReDim arryOp(5)
+                            arryOp(0) = "含む"
+                            arryOp(1) = "一致"
+                            arryOp(2) = "以上"
+                            arryOp(3) = "以下"
+                            arryOp(4) = "条件1、2の間"
+                            arryOp(5) = "値なし"
+                            ReDim arryOpVal(5)
+                            arryOpVal(0) = 1
+                            arryOpVal(1) = 2
+                            arryOpVal(2) = 3
+                            arryOpVal(3) = 4
+                            arryOpVal(4) = 5
+                            arryOpVal(5) = 6
+
+                        Case cDBstr.FTYPE.TNun
+                            ReDim arryOp(4)
+                            arryOp(0) = "一致"
+                            arryOp(1) = "以上"
+                            arryOp(2) = "以下"
+                            arryOp(3) = "条件1、2の間"
+                            arryOp(4) = "値なし"
+                            ReDim arryOpVal(4)
+                            arryOpVal(0) = 2
+                            arryOpVal(1) = 3
+                            arryOpVal(2) = 4
+                            arryOpVal(3) = 5
+                            arryOpVal(4) = 6
+                        Case cDBstr.FTYPE.TDate, cDBstr.FTYPE.TTime
+                            ReDim arryOp(4)
+                            arryOp(0) = "一致"
+                            arryOp(1) = "以上"
+                            arryOp(2) = "以下"
+                            arryOp(3) = "条件1、2の間"
+                            arryOp(4) = "値なし"
+                            ReDim arryOpVal(4)
+                            arryOpVal(0) = 2
+                            arryOpVal(1) = 3
+                            arryOpVal(2) = 4
+                            arryOpVal(3) = 5
+                            arryOpVal(4) = 6
+                        Case cDBstr.FTYPE.TBit
+                            ReDim arryOp(1)
+                            arryOp(0) = "チェック"
+                            arryOp(1) = "未チェック"
+                            ReDim arryOpVal(1)
+                            arryOpVal(0) = 7
+                            arryOpVal(1) = 8
+                        Case cDBstr.FTYPE.TMemo
+                            ReDim arryOp(2)
+                            arryOp(0) = "含む"
+                            arryOp(1) = "一致"
+                            arryOp(2) = "値なし"
+                            ReDim arryOpVal(2)
+                            arryOpVal(0) = 1
+                            arryOpVal(1) = 2
+                            arryOpVal(2) = 6
+                        Case cDBstr.FTYPE.TOLE
+                            ReDim arryOp(0)
+                            arryOp(0) = "含む"
+                            ReDim arryOpVal(0)
+                            arryOpVal(0) = 1
+                    End Select
+
+                    For iObj = 0 To UBound(arryOp)
+                        lvkey = OpKind.Items.Add(arryOp(iObj))
+                        CType(OpKind.Items(CInt(lvkey)), Editors.ListItemBase).Value = arryOpVal(iObj)
+                        CType(OpKind.Items(CInt(lvkey)), Editors.ListItemBase).Image = iFType
+                    Next iObj
+
+                    OpKind.ItemHeight = CInt(FRowHeight)
+                    OpKind.MaxDropDownItems = 8
+                    OpKind.Editable = False
+
+                    elsFind.CellRange = New Range(1, iRow, 1, iRow, RangeStyle.Value)
+                    elsFind.CellEditor = OpKind
+                    elsFind.CellEnabled = True
+                    elsFind(1, iRow).Value = 0
+                Else
+                    elsFind(1, iRow).Value = ""
+                End If
+                ChangeFindList(1, iRow)
+
+                elsFind.ActivePosition = palet
+            End If
+
+            If iCol = 1 Then
+                elsFind.Redraw = False
+
+                Dim iData(9) As String
+                Dim otmp As Integer
+                For otmp = 0 To 9
+                    iData(otmp) = elsFind(otmp + 2, iRow).Text + ""
+                Next
+
+                elsFind.CellRange = New Range(2, iRow, 11, iRow, RangeStyle.Value)
+                elsFind.CellEnabled = False
+                Dim incll As New Editors.TextEditor
+                elsFind.CellEditor = incll
+                elsFind.CellFont = New System.Drawing.Font(elsFind.Font.Name, FontSize, FontStyle.Regular)
+
+                Dim palet As Position = elsFind.ActivePosition
+                elsFind.ActivePosition = New Position(1, iRow)
+
+                lvkey = elsFind.ActiveCell.Value
+
+                If CDbl(lvkey) >= 0 And CStr(elsFind(1, iRow).Value) <> "" Then
+                    elsFind.CellPosition = New Position(iCol, iRow)
+                    ValList = CType(elsFind.CellEditor, Editors.SuperiorComboEditor)
+                    iOp = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Value
+                    iFType = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Image
+
+                    ReDim arryOp(0)
+                    arryOp(0) = ""
+                    Select Case iOp
+                        Case 1, 2
+                            elsFind.CellRange = New Range(2, iRow, 11, iRow, RangeStyle.Value)
+                            elsFind.CellEnabled = True
+                        Case 3, 4
+                            elsFind.CellRange = New Range(3, iRow, 11, iRow, RangeStyle.Value)
+                            elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
+                            elsFind.CellRange = New Range(2, iRow, 2, iRow, RangeStyle.Value)
+                            elsFind.CellEnabled = True
+                        Case 5
+                            elsFind.CellRange = New Range(4, iRow, 11, iRow, RangeStyle.Value)
+                            elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
+                            elsFind.CellRange = New Range(2, iRow, 3, iRow, RangeStyle.Value)
+                            elsFind.CellEnabled = True
+                        Case 0, 6, 7, 8
+                            elsFind.CellRange = New Range(2, iRow, 11, iRow, RangeStyle.Value)
+                            elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
+                    End Select
+
+                    If iOp >= 1 And iOp <= 5 Then
+                        Select Case iFType
+                            Case cDBstr.FTYPE.TStr, cDBstr.FTYPE.TMemo, cDBstr.FTYPE.TOLE
+                                lvkey = elsFind(0, iRow).Value
+                                ValList = CType(elsFind(0, iRow).Editor, Editors.SuperiorComboEditor)
+                                iID = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Description
+                                If UBound(pFindItem(iID).SelItem) > 0 Then
+                                    Dim dndc As New Editors.SuperiorComboEditor
+                                    For iObj = 1 To UBound(pFindItem(iID).SelItem)
+                                        dndc.Items.Add(pFindItem(iID).SelItem(iObj))
+                                    Next iObj
+                                    dndc.ItemHeight = CInt(FRowHeight)
+                                    dndc.MaxDropDownItems = 8
+                                    dndc.Editable = True
+                                    elsFind.CellEditor = dndc
+                                    For otmp = 0 To 9
+                                        elsFind(otmp + 2, iRow).Text = iData(otmp)
+                                    Next
+
+                                End If
+                                sFc = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Content
+                                If InStr(sFc, "番号", CompareMethod.Text) > 0 Or InStr(sFc, "ID", CompareMethod.Text) > 0 Then
+                                    elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
+                                Else
+                                    elsFind.CellImeMode = System.Windows.Forms.ImeMode.Hiragana
+                                End If
+                            Case cDBstr.FTYPE.TNun
+                                elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
+                                Dim kkf As New Editors.NumberEditor
+                                Dim elem As String = "########0"
+                                lvkey = elsFind(0, iRow).Value
+                                ValList = CType(elsFind(0, iRow).Editor, Editors.SuperiorComboEditor)
+                                iID = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Description
+                                If pFindItem(iID).Opt2 Then elem = "###,###,##0"
+                                If pFindItem(iID).Opt1 > 0 Then elem &= "." & New String("0"c, pFindItem(iID).Opt1)
+                                kkf.Format = New Editors.NumberFormat(elem, "", "", "-", "", "", "")
+                                kkf.DisplayFormat = New Editors.NumberFormat(elem, "", "", "-", "", "", "")
+                                kkf.NegativeColor = Color.Black
+                                elsFind.CellEditor = kkf
+                            Case cDBstr.FTYPE.TDate
+                                elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
+                                Dim kkf As New Editors.DateEditor
+                                kkf.MinDate = CDate("1900/1/1")
+                                kkf.MaxDate = CDate("2099/12/31")
+                                kkf.DisplayFormat = New Editors.DateDisplayFormat("", "", "")
+                                kkf.Format = New Editors.DateFormat("yyyy/MM/dd", "", "")
+                                kkf.ShowDropDown = Editors.Visibility.Visible
+                                kkf.ShowLiterals = Editors.ShowLiterals.None
+                                kkf.SpinOnKeys = True
+                                elsFind.CellEditor = kkf
+                                elsFind.CellFont = New System.Drawing.Font("ＭＳ ゴシック", FontSize, FontStyle.Regular)
+                            Case cDBstr.FTYPE.TTime
+                                elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
+                                Dim kkf As New Editors.DateEditor
+                                kkf.MinDate = CDate("1900/1/1")
+                                kkf.MaxDate = CDate("2099/12/31")
+                                kkf.DisplayFormat = New Editors.DateDisplayFormat("", "", "")
+                                kkf.Format = New Editors.DateFormat("HH:mm", "", "")
+                                kkf.ShowLiterals = Editors.ShowLiterals.Both
+                                elsFind.CellEditor = kkf
+                                elsFind.CellFont = New System.Drawing.Font("ＭＳ ゴシック", FontSize, FontStyle.Regular)
+                            Case cDBstr.FTYPE.TBit
+                        End Select
+                    End If
+                End If
+
+                elsFind.ActivePosition = palet
+            End If
+
+
+        Catch ey As Exception
+            MsgBox(ey.Message, MsgBoxStyle.Exclamation, Application.ProductName)
+        Finally
+            elsFind.Redraw = True
+        End Try
+    End Sub
+
+    Private Sub PaintRowColor()
+        Try
+            Dim iY As Integer
+            Dim iBk As Boolean
+            Dim iObj As Integer
+
+            Dim iop As Integer = elsList.TopLeft.Row
+            Dim inb As Integer = elsList.BottomRight.Row
+
+            If UBound(pRowColor) > 0 Then
+                For iY = inb To iop Step -1
+                    iBk = False
+                    For iObj = 1 To UBound(pRowColor)
+                        If elsList(pRowColor(iObj).ColNum, iY).Text = pRowColor(iObj).Value Then
+                            elsList.Rows(iY).BackColor = pRowColor(iObj).BKColor
+                            iBk = True
+                            Exit For
+                        End If
+                    Next iObj
+                    If Not iBk Then
+                        elsList.Rows(iY).BackColor = Color.Transparent
+                    End If
+                Next iY
+            End If
+        Catch ey As Exception
+            MsgBox(ey.Message, MsgBoxStyle.Exclamation, Application.ProductName)
+        End Try
+    End Sub
+
+    Public Function SaveEditData(ByVal Val As Object, ByVal iRow As Integer, ByVal iCol As Integer) As Boolean
+        Dim dbcMd As OleDbCommand = Nothing
+        Dim iObj As Integer
+        Dim SqlS As String = ""
+        Try
+            If iRow >= Me.MaxRow Or iCol > UBound(pListDat(0)) Then
+                Return True
+            ElseIf pListDat(iRow)(iCol) & "" = Val & "" Then
+                Return True
+            End If
+
+            Dim iData As Integer = ColToDataIDX(iCol)
+            Dim iFType As ucTableGrid.FTYPE = pDispItem(iData).ColType
+            If iFType = ucTableGrid.FTYPE.TBtn Then Return True
+
+            If Val & "" <> "" Then
+                Select Case iFType
+                    Case ucTableGrid.FTYPE.TDate
+                        If Not IsDate(Val) Then Return True
+                        Val = Format(CDate(Val), "yyyy/MM/dd")
+                    Case ucTableGrid.FTYPE.TNun
+                        If Not IsNumeric(Val) Then Return True
+                    Case ucTableGrid.FTYPE.TTime
+                        If Not IsDate("2003/01/08 " & Val) Then Return True
+                    Case ucTableGrid.FTYPE.TStr
+                        If Len(Val) > 150 Then Val = Strings.Left(CStr(Val), 150)
+                    Case ucTableGrid.FTYPE.TMemo
+                        If Len(Val) > 5000 Then Val = Strings.Left(CStr(Val), 5000)
+                End Select
+            End If
+
+
+            dbcMd = pDB.CreateCommand
+            SqlS = "UPDATE " & pTableName & " SET"
+
+            SqlS &= " [" & pDispItem(iData).ColName & "]"
+            SqlS &= " = " & cDBstr.SetDB(Val, FieldTypeString(iFType))
+
+            SqlS &= " WHERE "
+            For iObj = 1 To UBound(pPKItem)
+                If iObj > 1 Then SqlS &= " AND"
+                SqlS &= " [" & pPKItem(iObj).ColName & "]"
+                SqlS &= " = " & cDBstr.SetDB(pListDat(iRow)(iObj - 1), FieldTypeString(pPKItem(iObj).ColType))
+            Next
+            dbcMd.CommandText = SqlS
+            dbcMd.ExecuteNonQuery()
+            pListDat(iRow)(iCol) = Val
+            Return True
+        Catch ey As Exception
+            Return False
+        Finally
+            dbcMd = Nothing
+        End Try
+    End Function
+
+
+End Class
