@@ -14,6 +14,7 @@ Public Class cDBstr
         TTime 'Time
         TMemo 'Memo
         TBit 'ビット
+        TOLE 'OLE
     End Enum
     '***********************************************************************
 

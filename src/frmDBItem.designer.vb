@@ -138,6 +138,9 @@ Partial Class frmDBItem
         'eltList
         '
         Me.eltList.Data = CType(resources.GetObject("eltList.Data"), GrapeCity.Win.ElTabelle.SheetData)
+        Me.eltList.MaxColumns = 1
+        Me.eltList.MaxRows = 99
+        Me.eltList.Columns(0).Width = 300
         Me.eltList.Location = New System.Drawing.Point(98, 89)
         Me.eltList.Name = "eltList"
         Me.eltList.Size = New System.Drawing.Size(361, 315)

@@ -137,6 +137,7 @@ Partial Class frmGroupInp
         'eltList
         '
         Me.eltList.Data = CType(resources.GetObject("eltList.Data"), GrapeCity.Win.ElTabelle.SheetData)
+        Me.eltList.MaxColumns = 250
         Me.eltList.Dock = System.Windows.Forms.DockStyle.Fill
         Me.eltList.Location = New System.Drawing.Point(0, 52)
         Me.eltList.Margin = New System.Windows.Forms.Padding(4)

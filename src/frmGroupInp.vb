@@ -160,10 +160,10 @@ Public Class frmGroupInp
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.Filter = "ｴｸｾﾙﾌｧｲﾙ(*.xls)|*.xls" & _
                 "|CSVﾌｧｲﾙ(*.csv)|*.csv|Unicode CSVﾌｧｲﾙ(*.csv)|*.csv"
-            Dim objDS As Windows.Forms.DialogResult = OpenFileDialog1.ShowDialog(Me)
+            Dim objDS As System.Windows.Forms.DialogResult = OpenFileDialog1.ShowDialog(Me)
             Dim FileName As String
 
-            If objDS = Windows.Forms.DialogResult.OK Then
+            If objDS = System.Windows.Forms.DialogResult.OK Then
                 FileName = OpenFileDialog1.FileName
                 FileType = OpenFileDialog1.FilterIndex
             Else
@@ -538,7 +538,7 @@ Public Class frmGroupInp
             Dim vhit As SheetArea
             Dim selY As Integer = e.Y
             rng = New Range
-            If e.Button = Windows.Forms.MouseButtons.Right Then
+            If e.Button = System.Windows.Forms.MouseButtons.Right Then
                 vhit = eltList.HitTest(New Point(e.X, e.Y), rng)
                 If vhit = SheetArea.SheetContent Then
                     '行インサート可能

@@ -315,7 +315,7 @@ Partial Public Class frmMain
         Try
             Dim frmI As New frmViewItem(LType, 0)
 
-            If frmI.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            If frmI.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 If LType = 0 Then
                     pMLItem.SetIni(gDB.DB, 0, gUID, 0)
                     IniMainData(False)
@@ -541,7 +541,7 @@ Partial Public Class frmMain
                     iCount = iCount + 1
                     pMLItem.FindCount = iCount
 
-                    pMLItem.Item(iCount) = dbInt(myItem(iItem - 1)!ITM_ID)
+                    pMLItem(iCount) = dbInt(myItem(iItem - 1)!ITM_ID)
                     pMLItem.FindAgree(iCount) = CType(tgMain.AgrKind(i), clsListItem.FAGREE)
                     pMLItem.FindWord(iCount) = tgMain.AgrWord(i)
                 End If
@@ -564,8 +564,8 @@ Partial Public Class frmMain
 
             iCount = 0
             For i As Integer = 1 To pMLItem.FindCount
-                If pMLItem.Item(i) >= 0 Then
-                    tgMain(i - 1) = pMLItem.GetFindItemName(pMLItem.Item(i))
+                If pMLItem(i) >= 0 Then
+                    tgMain(i - 1) = pMLItem.GetFindItemName(pMLItem(i))
                     tgMain.AgrKind(i - 1) = pMLItem.FindAgree(i)
                     tgMain.AgrWord(i - 1) = pMLItem.FindWord(i)
                 End If

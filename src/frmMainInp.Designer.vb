@@ -237,6 +237,8 @@ Partial Class frmMainInp
         'eltList
         '
         Me.eltList.Data = CType(resources.GetObject("eltList.Data"), GrapeCity.Win.ElTabelle.SheetData)
+        Me.eltList.MaxColumns = 1
+        Me.eltList.Columns(0).Width = 440
         Me.eltList.Dock = System.Windows.Forms.DockStyle.Fill
         Me.eltList.Location = New System.Drawing.Point(0, 52)
         Me.eltList.Name = "eltList"

@@ -469,8 +469,8 @@ Public Class frmMainInp
 
             If xlApp IsNot Nothing Then
                 xlApp.DisplayAlerts = True
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlBook)
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
+                If System.Runtime.InteropServices.Marshal.IsComObject(xlBook) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlBook)
+                If System.Runtime.InteropServices.Marshal.IsComObject(xlApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp)
                 xlBook = Nothing
                 xlApp = Nothing
             Else

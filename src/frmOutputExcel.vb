@@ -128,7 +128,7 @@ Public Class frmOutputExcel
                 ' UpdateDisp saves that number.
                 db("EX_Order") = 9999
                 db("EX_FileName") = sFName
-                If db.UpdateData(gDB.DB, {-1}) = False Then
+                If db.UpdateData(gDB.DB, -1) = False Then
                     stm = "テンプレートファイルの登録に失敗しました。"
                     stm += vbCrLf & db.ERRSTR
                     MsgBox(stm, MsgBoxStyle.Exclamation, "ワイドベース")
@@ -324,7 +324,7 @@ Public Class frmOutputExcel
                 Exit Sub
             End If
 
-            If db.ReadData(gDB.DB, {n}) = False Then
+            If db.ReadData(gDB.DB, n) = False Then
                 stm = "テンプレートファイルの取得に失敗しました。"
                 stm += vbCrLf & db.ERRSTR
                 MsgBox(stm, MsgBoxStyle.Exclamation, "ワイドベース")
@@ -379,7 +379,7 @@ Public Class frmOutputExcel
                 Exit Sub
             End If
 
-            If db.DeleteData(gDB.DB, {n}) = False Then
+            If db.DeleteData(gDB.DB, n) = False Then
                 stm = "テンプレートファイルの削除に失敗しました。"
                 stm += vbCrLf & db.ERRSTR
                 MsgBox(stm, MsgBoxStyle.Exclamation, "ワイドベース")

@@ -118,6 +118,8 @@ Partial Class frmRelationInp
         'eltList
         '
         Me.eltList.Data = CType(resources.GetObject("eltList.Data"), GrapeCity.Win.ElTabelle.SheetData)
+        Me.eltList.MaxColumns = 1
+        Me.eltList.Columns(0).Width = 380
         Me.eltList.Dock = System.Windows.Forms.DockStyle.Fill
         Me.eltList.Location = New System.Drawing.Point(0, 52)
         Me.eltList.Name = "eltList"

@@ -14,7 +14,7 @@ Public Class frmSelectXls
             Next
             ' Preselects the first sheet so that Read always returns a name.
             lstSheet.SelectedIndex = 0
-            If Me.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If Me.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Return lstSheet.Text
             Else
                 Return ""

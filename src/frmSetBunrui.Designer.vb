@@ -63,6 +63,11 @@ Partial Class frmSetBunrui
         'eltBunrui
         '
         Me.eltBunrui.Data = CType(resources.GetObject("eltBunrui.Data"), GrapeCity.Win.ElTabelle.SheetData)
+        Me.eltBunrui.MaxColumns = 3
+        Me.eltBunrui.MaxRows = 10
+        Me.eltBunrui.Columns(0).Width = 240
+        Me.eltBunrui.Columns(1).Width = 240
+        Me.eltBunrui.Columns(2).Width = 240
         Me.eltBunrui.Location = New System.Drawing.Point(22, 22)
         Me.eltBunrui.Name = "eltBunrui"
         Me.eltBunrui.Size = New System.Drawing.Size(786, 283)

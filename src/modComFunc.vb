@@ -909,8 +909,8 @@ Module modComFunc
                 bk.Sheets.Copy()
                 bk.close(False)
                 xl.DisplayAlerts = True
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(bk)
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xl)
+                If System.Runtime.InteropServices.Marshal.IsComObject(bk) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(bk)
+                If System.Runtime.InteropServices.Marshal.IsComObject(xl) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xl)
                 bk = Nothing
                 xl = Nothing
                 Ret = True

@@ -1492,7 +1492,7 @@ Module modWDBFunc
             OFD.DefaultExt = "wdb"
             OFD.Filter = "ﾜｲﾄﾞﾍﾞｰｽﾌｧｲﾙ|*.wdb"
 
-            If OFD.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If OFD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 pFilePath = OFD.FileName
             Else
                 Return False
@@ -1560,7 +1560,7 @@ Module modWDBFunc
             SFD.Title = "出力先の選択"
             SFD.Filter = "ﾜｲﾄﾞﾍﾞｰｽﾌｧｲﾙ|*.wdb"
 
-            If SFD.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If SFD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 FilePath = SFD.FileName
                 ' Only names longer than three characters are checked, and the extension test
                 ' ignores case.
@@ -2037,7 +2037,7 @@ Module modWDBFunc
 
             OutputExcelDBtoFile = oFile
 
-        Catch ex As Exception
+        Catch
             OutputExcelDBtoFile = ""
         Finally
             CMD = Nothing
@@ -2748,8 +2748,8 @@ Module modWDBFunc
 
                 If xlA IsNot Nothing Then
                     xlA.DisplayAlerts = True
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlB)
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(xlA)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(xlB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlB)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(xlA) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlA)
                     xlB = Nothing
                     xlA = Nothing
                 Else
@@ -2795,8 +2795,8 @@ Module modWDBFunc
             sMsg = "[" & Trim(iMainID & " " & sMain) & "] (" & sExTitle & ")を出力"
             Call SetOPLog(LOGTYPE.OUTPUT, sMsg, iMainID)
 
-        Catch ex As Exception
-            MsgBox("エクセルファイルの出力に失敗しました。" & ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
+        Catch exc As Exception
+            MsgBox("エクセルファイルの出力に失敗しました。" & exc.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
             CMD = Nothing
             EX = Nothing

@@ -1,9 +1,7 @@
 Imports GrapeCity.Win.ElTabelle
 Imports JRO
 Imports System.Runtime.InteropServices
-Imports JalviRel.GCWork
 Imports GrapeCity.Win.ElTabelle.Editors
-Imports JalviRel.DBINFO
 Partial Public Class ucTableGrid
     Inherits System.Windows.Forms.UserControl
 

@@ -76,7 +76,7 @@ Partial Public Class ucTableGrid
                     ' value against every Text or Memo find item, then jumps past the Select.
                     If myFType = FTYPE.TALL Then
                         For intF3 As Integer = 1 To Me.FindItemCount
-                            If Me.FindItemType(intF3) = SchType.Text Or Me.FindItemType(intF3) = SchType.Memo Then
+                            If Me.FindItemType(intF3) = FTYPE.TStr Or Me.FindItemType(intF3) = FTYPE.TMemo Then
                                 For intF2 = 1 To UBound(StrValueN)
                                     strWhe = strWhe & IIf(strWhe = "", "", " OR ")
                                     strWhe = strWhe & "[" & Me.FindItemName(intF3) & "] LIKE " & cDBstr.strLikeDB(StrValueN(intF2), "FR")

@@ -52,6 +52,7 @@ Partial Public Class ucTableGrid
         TTime = 3
         TMemo = 4
         TBit = 5
+        TOLE = 6
         TBtn = 100
         TALL = 101
     End Enum

@@ -38,6 +38,8 @@ Partial Class ucTableGrid
         'elsFind
         '
         Me.elsFind.Data = CType(resources.GetObject("elsFind.Data"), GrapeCity.Win.ElTabelle.SheetData)
+        Me.elsFind.MaxColumns = 12
+        Me.elsFind.MaxRows = 10
         Me.elsFind.Dock = System.Windows.Forms.DockStyle.Top
         Me.elsFind.Location = New System.Drawing.Point(0, 0)
         Me.elsFind.Name = "elsFind"

@@ -4,7 +4,6 @@ Imports System.Data.OleDb
 
 Partial Public Class ucTableGrid
 
-    Private Const WM_LBUTTONDOWN As Integer = 513
     Private Const WM_RBUTTONDOWN As Integer = 516
 
     Private Declare Auto Function SendMessage Lib "user32.dll" ( _

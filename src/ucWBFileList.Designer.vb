@@ -115,7 +115,6 @@ Partial Class ucWBFileList
         '
         Me.ilstFile.ImageStream = CType(resources.GetObject("ilstFile.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ilstFile.TransparentColor = System.Drawing.Color.Transparent
-        Me.ilstFile.Images.SetKeyName(0, "32px-Crystal_Clear_mimetype_cdr.png")
         '
         'OpenFileDialog1
         '
@@ -170,7 +169,6 @@ Partial Class ucWBFileList
         '
         Me.ilstFileS.ImageStream = CType(resources.GetObject("ilstFileS.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ilstFileS.TransparentColor = System.Drawing.Color.Transparent
-        Me.ilstFileS.Images.SetKeyName(0, "32px-Crystal_Clear_mimetype_cdr.png")
         '
         'ucWBFileList
         '
