@@ -26,15 +26,15 @@ Public Class frmLogin
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
-            If Not CheckPass(pCN, txtPassWD.Text) Then
+            If CheckPass(pCN, txtPassWD.Text) Then
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
+            Else
                 MsgBox("パスワードが違います。", MsgBoxStyle.Exclamation, "ワイドベース")
                 txtPassWD.SelectAll()
                 txtPassWD.Focus()
-                Me.DialogResult = System.Windows.Forms.DialogResult.None
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
-            Me.DialogResult = System.Windows.Forms.DialogResult.None
         End Try
     End Sub
 End Class

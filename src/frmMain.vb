@@ -287,6 +287,7 @@ Partial Public Class frmMain
             tgRel.ClsPKCol()
             tgRel.AddPKCol("R_ID", ucTableGrid.FTYPE.TNun)
 
+            pRLItem.SetIni(gDB.DB, 1, gUID, 0)
             Call GetItemInfo(pRIInfo, 1)
             Call ChangeItemNo(pRIInfo, pRLItem)
 

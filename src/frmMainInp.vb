@@ -434,7 +434,7 @@ Public Class frmMainInp
                 xlSheet = xlApp.ActiveWorkbook.WorkSheets("関連ファイル")
                 Try
                     For Each LItem In ucFile.lstFile.Items
-                        FPath = LItem.SubItems(1).Text
+                        FPath = LItem.SubItems(2).Text
                         If FileExistsE(FPath) Then
                             If OBJ IsNot Nothing Then
                                 X = X + OBJ.Width + 30

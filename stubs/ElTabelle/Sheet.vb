@@ -12,13 +12,13 @@ Namespace GrapeCity.Win.ElTabelle
     Public Class Sheet
         Inherits DataGridView
 
-        Private cr As New Range
-        Private cols As New List(Of Column)
-        Private rws As RowCollection
         Private pendPos As Position, pend As Object, pendOn As Boolean
-        Private imeH As New ImeHandler
 
         Public Property Data As SheetData
+        Public Property CellRange As New Range
+        Public Shadows ReadOnly Property Columns As New List(Of Column)
+        Public Shadows ReadOnly Property Rows As RowCollection
+        Public ReadOnly Property Ime As New ImeHandler
         Public Shadows Property VirtualMode As Boolean
         Public Property AllowClipboard As Boolean = True
         Public ReadOnly Property ShortCuts As New ShortCutCollection
@@ -39,7 +39,7 @@ Namespace GrapeCity.Win.ElTabelle
         Public Shadows Event KeyDown As KeyEventHandler
 
         Public Sub New()
-            rws = New RowCollection(Me)
+            Rows = New RowCollection(Me)
             ColumnHeaders = New HeaderCollection(Me, True)
             RowHeaders = New HeaderCollection(Me, False)
             MyBase.VirtualMode = True
@@ -51,30 +51,19 @@ Namespace GrapeCity.Win.ElTabelle
 
         ' ---- size, rows and columns ----
 
-        Public Shadows ReadOnly Property Columns As List(Of Column)
-            Get
-                Return cols
-            End Get
-        End Property
-        Public Shadows ReadOnly Property Rows As RowCollection
-            Get
-                Return rws
-            End Get
-        End Property
-
         Public Property MaxColumns As Integer
             Get
-                Return cols.Count
+                Return Columns.Count
             End Get
             Set(n As Integer)
-                While cols.Count > n
-                    cols.RemoveAt(cols.Count - 1)
-                    MyBase.Columns.RemoveAt(cols.Count)
+                While Columns.Count > n
+                    Columns.RemoveAt(Columns.Count - 1)
+                    MyBase.Columns.RemoveAt(Columns.Count)
                 End While
-                While cols.Count < n
+                While Columns.Count < n
                     Dim g As New DataGridViewColumn(New SCell) With {.SortMode = DataGridViewColumnSortMode.NotSortable, .ValueType = GetType(String)}
                     MyBase.Columns.Add(g)
-                    cols.Add(New Column(g))
+                    Columns.Add(New Column(g))
                 End While
                 SyncRows()
             End Set
@@ -82,18 +71,18 @@ Namespace GrapeCity.Win.ElTabelle
 
         Public Property MaxRows As Integer
             Get
-                Return rws.L.Count
+                Return Rows.L.Count
             End Get
             Set(n As Integer)
-                If n < rws.L.Count Then rws.L.RemoveRange(n, rws.L.Count - n)
-                rws.L.AddRange(New Row(n - rws.L.Count - 1) {})
+                If n < Rows.L.Count Then Rows.L.RemoveRange(n, Rows.L.Count - n)
+                Rows.L.AddRange(New Row(n - Rows.L.Count - 1) {})
                 SyncRows()
             End Set
         End Property
 
         ' The DataGridView can hold rows only while it has columns.
         Private Sub SyncRows()
-            MyBase.RowCount = If(cols.Count > 0, rws.L.Count, 0)
+            MyBase.RowCount = If(Columns.Count > 0, Rows.L.Count, 0)
         End Sub
 
         Friend Function GRow(i As Integer) As DataGridViewRow
@@ -114,19 +103,19 @@ Namespace GrapeCity.Win.ElTabelle
 
         ''' <summary>Inserts n blank rows at row; with keep, as many rows fall off the end so MaxRows stays.</summary>
         Public Sub InsertRow(row As Integer, n As Integer, keep As Boolean)
-            rws.L.InsertRange(row, New Row(n - 1) {})
-            If keep Then rws.L.RemoveRange(rws.L.Count - n, n)
+            Rows.L.InsertRange(row, New Row(n - 1) {})
+            If keep Then Rows.L.RemoveRange(Rows.L.Count - n, n)
             RowsMoved()
         End Sub
         ''' <summary>Removes n rows at row; with keep, as many blank rows are added at the end.</summary>
         Public Sub RemoveRow(row As Integer, n As Integer, keep As Boolean)
-            rws.L.RemoveRange(row, n)
-            If keep Then rws.L.AddRange(New Row(n - 1) {})
+            Rows.L.RemoveRange(row, n)
+            If keep Then Rows.L.AddRange(New Row(n - 1) {})
             RowsMoved()
         End Sub
         Private Sub RowsMoved()
-            For i As Integer = 0 To rws.L.Count - 1
-                If rws.L(i) IsNot Nothing Then rws.L(i).I = i
+            For i As Integer = 0 To Rows.L.Count - 1
+                If Rows.L(i) IsNot Nothing Then Rows.L(i).I = i
             Next
             SyncRows()
             Invalidate()
@@ -134,8 +123,8 @@ Namespace GrapeCity.Win.ElTabelle
 
         Public WriteOnly Property FreezeColumns As Integer
             Set(n As Integer)
-                If n < cols.Count Then cols(n).G.Frozen = False
-                If n > 0 AndAlso n <= cols.Count Then cols(n - 1).G.Frozen = True
+                If n < Columns.Count Then Columns(n).G.Frozen = False
+                If n > 0 AndAlso n <= Columns.Count Then Columns(n - 1).G.Frozen = True
             End Set
         End Property
 
@@ -149,12 +138,6 @@ Namespace GrapeCity.Win.ElTabelle
             Set(v As Boolean)
                 If v Then Invalidate()
             End Set
-        End Property
-
-        Public ReadOnly Property Ime As ImeHandler
-            Get
-                Return imeH
-            End Get
         End Property
 
         ' ---- values ----
@@ -173,16 +156,16 @@ Namespace GrapeCity.Win.ElTabelle
                 Return e.Value
             End If
             Dim v As Object = Nothing
-            If rws.L(r) IsNot Nothing Then rws.L(r).V.TryGetValue(c, v)
+            If Rows.L(r) IsNot Nothing Then Rows.L(r).V.TryGetValue(c, v)
             Return v
         End Function
 
         Friend Sub SetV(c As Integer, r As Integer, v As Object)
             If VirtualMode Then
             ElseIf v Is Nothing Then
-                If rws.L(r) IsNot Nothing Then rws.L(r).V.Remove(c)
+                If Rows.L(r) IsNot Nothing Then Rows.L(r).V.Remove(c)
             Else
-                rws(r).V(c) = v
+                Rows(r).V(c) = v
             End If
             If c < MyBase.ColumnCount AndAlso r < MyBase.RowCount Then InvalidateCell(c, r)
         End Sub
@@ -201,30 +184,22 @@ Namespace GrapeCity.Win.ElTabelle
 
         ' ---- styles through CellRange / CellPosition ----
 
-        Public Property CellRange As Range
-            Get
-                Return cr
-            End Get
-            Set(v As Range)
-                cr = v
-            End Set
-        End Property
         Public WriteOnly Property CellPosition As Position
             Set(p As Position)
-                cr = New Range(p.Column, p.Row, p.Column, p.Row)
+                CellRange = New Range(p.Column, p.Row, p.Column, p.Row)
             End Set
         End Property
         Public Property CellValue As Object
             Get
-                Return GetV(cr.LeftColumn, cr.TopRow)
+                Return GetV(CellRange.LeftColumn, CellRange.TopRow)
             End Get
             Set(v As Object)
-                SetV(cr.LeftColumn, cr.TopRow, v)
+                SetV(CellRange.LeftColumn, CellRange.TopRow, v)
             End Set
         End Property
         Public Property CellEditor As EditorBase
             Get
-                Return EditorAt(cr.LeftColumn, cr.TopRow)
+                Return EditorAt(CellRange.LeftColumn, CellRange.TopRow)
             End Get
             Set(v As EditorBase)
                 SetSty("Editor", v)
@@ -267,16 +242,16 @@ Namespace GrapeCity.Win.ElTabelle
         End Function
 
         Private Sub SetSty(k As String, v As Object)
-            Dim t As Integer = Math.Max(0, cr.TopRow), b As Integer = OpenEnd(cr.BottomRow)
-            For c As Integer = Math.Max(0, cr.LeftColumn) To Math.Min(cr.RightColumn, MaxColumns - 1)
-                cols(c).Rules.RemoveAll(Function(x) x.K = k AndAlso x.T >= t AndAlso x.B <= b)
-                cols(c).Rules.Add(New Rule With {.T = t, .B = b, .K = k, .V = v})
+            Dim t As Integer = Math.Max(0, CellRange.TopRow), b As Integer = OpenEnd(CellRange.BottomRow)
+            For c As Integer = Math.Max(0, CellRange.LeftColumn) To Math.Min(CellRange.RightColumn, MaxColumns - 1)
+                Columns(c).Rules.RemoveAll(Function(x) x.K = k AndAlso x.T >= t AndAlso x.B <= b)
+                Columns(c).Rules.Add(New Rule With {.T = t, .B = b, .K = k, .V = v})
             Next
             Invalidate()
         End Sub
 
         Friend Function Sty(c As Integer, r As Integer, k As String) As Object
-            Dim l As List(Of Rule) = cols(c).Rules
+            Dim l As List(Of Rule) = Columns(c).Rules
             For i As Integer = l.Count - 1 To 0 Step -1
                 If l(i).K = k AndAlso r >= l(i).T AndAlso r <= l(i).B Then Return l(i).V
             Next
@@ -288,7 +263,7 @@ Namespace GrapeCity.Win.ElTabelle
         End Function
 
         Friend Function IsEnabled(c As Integer, r As Integer) As Boolean
-            Return cols(c).Enabled AndAlso Not False.Equals(Sty(c, r, "Enabled"))
+            Return Columns(c).Enabled AndAlso Not False.Equals(Sty(c, r, "Enabled"))
         End Function
 
         ''' <summary>Clears values, styles or both in the range.</summary>
@@ -297,16 +272,16 @@ Namespace GrapeCity.Win.ElTabelle
             Dim t As Integer = Math.Max(0, rg.TopRow), b As Integer = OpenEnd(rg.BottomRow)
             If (m And DataTransferMode.Value) <> 0 Then
                 For r As Integer = t To Math.Min(b, MaxRows - 1)
-                    If rws.L(r) IsNot Nothing Then
+                    If Rows.L(r) IsNot Nothing Then
                         For c As Integer = c1 To c2
-                            rws.L(r).V.Remove(c)
+                            Rows.L(r).V.Remove(c)
                         Next
                     End If
                 Next
             End If
             If (m And DataTransferMode.Style) <> 0 Then
                 For c As Integer = c1 To c2
-                    cols(c).Rules.RemoveAll(Function(x) x.T >= t AndAlso x.B <= b)
+                    Columns(c).Rules.RemoveAll(Function(x) x.T >= t AndAlso x.B <= b)
                 Next
             End If
             Invalidate()
@@ -324,7 +299,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Return New Position(Math.Max(0, CurrentCellAddress.X), Math.Max(0, CurrentCellAddress.Y))
             End Get
             Set(p As Position)
-                If p.Column >= 0 AndAlso p.Column < MaxColumns AndAlso p.Row >= 0 AndAlso p.Row < MaxRows AndAlso cols(p.Column).G.Visible Then
+                If p.Column >= 0 AndAlso p.Column < MaxColumns AndAlso p.Row >= 0 AndAlso p.Row < MaxRows AndAlso Columns(p.Column).G.Visible Then
                     CurrentCell = MyBase.Item(p.Column, p.Row)
                 End If
             End Set
@@ -427,14 +402,20 @@ Namespace GrapeCity.Win.ElTabelle
         Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
             RaiseEvent LeaveEdit(Me, New LeaveEditEventArgs)
             pendOn = False
+            If TypeOf EditorAt(e.ColumnIndex, e.RowIndex) Is SuperiorComboEditor Then
+                Dim p As New Position(e.ColumnIndex, e.RowIndex)
+                BeginInvoke(New MethodInvoker(Sub() RaiseEvent CellNotify(Me, New CellNotifyEventArgs(p, CellNotifyEvents.DropdownClosed))))
+            End If
         End Sub
 
         Protected Overrides Sub OnCellValueNeeded(e As DataGridViewCellValueEventArgs)
             e.Value = Txt(e.ColumnIndex, e.RowIndex)
         End Sub
 
-        ' A check box toggles on click; a button makes its cell active, then raises CellNotify.
+        ' A check box toggles on click, a combo opens for editing; a button makes its cell active,
+        ' then raises CellNotify.
         Protected Overrides Sub OnCellClick(e As DataGridViewCellEventArgs)
+            MyBase.OnCellClick(e)
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             Dim ed As EditorBase = EditorAt(e.ColumnIndex, e.RowIndex)
             If TypeOf ed Is CheckBoxEditor AndAlso IsEnabled(e.ColumnIndex, e.RowIndex) Then
@@ -448,7 +429,6 @@ Namespace GrapeCity.Win.ElTabelle
                 End If
             ElseIf TypeOf ed Is SuperiorComboEditor AndAlso Not IsCurrentCellInEditMode Then
                 EditState = True
-                If IsCurrentCellInEditMode Then CType(EditingControl, ComboBox).DroppedDown = True
             ElseIf TypeOf ed Is ButtonEditor Then
                 ActivePosition = New Position(e.ColumnIndex, e.RowIndex)
                 RaiseEvent CellNotify(Me, New CellNotifyEventArgs(ActivePosition, CellNotifyEvents.ButtonClicked))
@@ -457,14 +437,13 @@ Namespace GrapeCity.Win.ElTabelle
         End Sub
 
         Protected Overrides Sub OnCellDoubleClick(e As DataGridViewCellEventArgs)
+            MyBase.OnCellDoubleClick(e)
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then RaiseEvent CellDoubleClick(Me, New ClickEventArgs)
         End Sub
 
-        Friend Sub DropClosed(sender As Object, e As EventArgs)
-            BeginInvoke(New MethodInvoker(Sub()
-                                              EndEdit()
-                                              RaiseEvent CellNotify(Me, New CellNotifyEventArgs(ActivePosition, CellNotifyEvents.DropdownClosed))
-                                          End Sub))
+        ' Choosing an item ends the combo's edit.
+        Friend Sub ComboPicked(sender As Object, e As EventArgs)
+            BeginInvoke(New MethodInvoker(AddressOf EndEdit))
         End Sub
 
         Protected Overrides Sub OnCellEnter(e As DataGridViewCellEventArgs)
@@ -492,7 +471,7 @@ Namespace GrapeCity.Win.ElTabelle
             Dim f As Object = Sty(c, r, "Font"), bk As Object = Sty(c, r, "Back")
             If f IsNot Nothing Then s.Font = f
             If bk IsNot Nothing AndAlso bk <> Color.Transparent Then s.BackColor = bk
-            If rws.L(r) IsNot Nothing AndAlso rws.L(r).BackColor.A > 0 Then s.BackColor = rws.L(r).BackColor
+            If Rows.L(r) IsNot Nothing AndAlso Rows.L(r).BackColor.A > 0 Then s.BackColor = Rows.L(r).BackColor
             Dim ed As EditorBase = EditorAt(c, r)
             Dim h As Object = Sty(c, r, "AlignH")
             Dim hc As Integer = If(h = AlignHorizontal.Center, 1, If(h = AlignHorizontal.Left OrElse TypeOf ed IsNot NumberEditor, 0, 2))
@@ -504,7 +483,7 @@ Namespace GrapeCity.Win.ElTabelle
 
         Protected Overrides Sub OnRowPostPaint(e As DataGridViewRowPostPaintEventArgs)
             MyBase.OnRowPostPaint(e)
-            Dim t As String = If(rws.L(e.RowIndex) Is Nothing, "", rws.L(e.RowIndex).Caption)
+            Dim t As String = If(Rows.L(e.RowIndex) Is Nothing, "", Rows.L(e.RowIndex).Caption)
             If t = "" Then t = (e.RowIndex + 1).ToString
             TextRenderer.DrawText(e.Graphics, t, If(RowHeadersDefaultCellStyle.Font, Font),
                 New Rectangle(e.RowBounds.Left + 2, e.RowBounds.Top, RowHeadersWidth - 4, e.RowBounds.Height),
@@ -516,7 +495,6 @@ Namespace GrapeCity.Win.ElTabelle
         ' Registered shortcuts take their key first. Enter ends an edit and is reported through
         ' KeyDown; Ctrl+Enter starts a new line in a multi-line cell.
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
-            Console.Error.WriteLine("DBG cmdkey " & CInt(keyData).ToString("X") & " edit=" & IsCurrentCellInEditMode & " ec=" & (EditingControl IsNot Nothing))
             For Each sc As ShortCut In ShortCuts
                 If sc.Key = keyData Then
                     For Each a As KeyAction In sc.Actions
@@ -553,7 +531,6 @@ Namespace GrapeCity.Win.ElTabelle
             RaiseEvent KeyDown(Me, e)
             If e.Handled OrElse IsCurrentCellInEditMode Then Return
             e.Handled = True
-            Console.Error.WriteLine("DBG keydown " & CInt(e.KeyData).ToString("X") & " edit=" & IsCurrentCellInEditMode)
             Select Case e.KeyData
                 Case Keys.Control Or Keys.C : DoClip(ClippingAction.Copy)
                 Case Keys.Control Or Keys.V : DoClip(ClippingAction.Paste)
@@ -576,7 +553,6 @@ Namespace GrapeCity.Win.ElTabelle
         ' ClippingData comes first and can cancel; then the selection is copied as tab/CRLF text,
         ' or such text is pasted from the active cell on (never past the last row or column).
         Private Sub DoClip(a As ClippingAction)
-            Console.Error.WriteLine("DBG doclip " & a)
             If Not AllowClipboard Then Return
             Dim e As New ClippingDataEventArgs(a, False)
             RaiseEvent ClippingData(Me, e)
@@ -657,11 +633,13 @@ Namespace GrapeCity.Win.ElTabelle
                 Dim tb As TextBox = CType(Sh.EditingControl, TextBox)
                 Dim te As TextEditor = TryCast(ed, TextEditor)
                 tb.MaxLength = If(te IsNot Nothing AndAlso te.MaxLength > 0, te.MaxLength, 32767)
+                tb.Multiline = te IsNot Nothing AndAlso te.MultiLine
                 If ime IsNot Nothing Then tb.ImeMode = ime
                 Return
             End If
             Dim cb As DataGridViewComboBoxEditingControl = Sh.EditingControl
             cb.EditingControlDataGridView = Sh
+            cb.EditingControlRowIndex = rowIndex
             cb.Font = style.Font
             cb.DropDownStyle = If(sc.Editable, ComboBoxStyle.DropDown, ComboBoxStyle.DropDownList)
             If sc.MaxDropDownItems > 0 Then cb.MaxDropDownItems = sc.MaxDropDownItems
@@ -672,8 +650,8 @@ Namespace GrapeCity.Win.ElTabelle
             Next
             cb.SelectedIndex = cb.FindStringExact(initialFormattedValue & "")
             If sc.Editable Then cb.Text = initialFormattedValue & ""
-            RemoveHandler cb.DropDownClosed, AddressOf Sh.DropClosed
-            AddHandler cb.DropDownClosed, AddressOf Sh.DropClosed
+            RemoveHandler cb.SelectionChangeCommitted, AddressOf Sh.ComboPicked
+            AddHandler cb.SelectionChangeCommitted, AddressOf Sh.ComboPicked
         End Sub
 
         Protected Overrides Sub Paint(g As Graphics, clipBounds As Rectangle, bounds As Rectangle, rowIndex As Integer, state As DataGridViewElementStates,
