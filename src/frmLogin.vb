@@ -9,7 +9,10 @@ Public Class frmLogin
             If CheckPass(CN, "") Then Return True
             pCN = CN
             txtPassWD.Text = ""
-            Return Me.ShowDialog(OWR) = System.Windows.Forms.DialogResult.OK
+            ShowLogin = Me.ShowDialog(OWR) = System.Windows.Forms.DialogResult.OK
+            ' Disposed at once: under Mono a dialog that owned a message box throws when it is finalized.
+            Me.Dispose()
+            Return ShowLogin
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         End Try
