@@ -88,8 +88,10 @@ Public Class frmDBItem
                     End If
 
                     ' Append the new field as the last layout column; with ItemCount 5 it takes
-                    ' slot 6, width 15.
+                    ' slot 6, width 15. A layout never saved lists every field already, this one
+                    ' last, so it keeps that slot.
                     ind = LI.ItemCount
+                    If LI.ItemID(ind) = cDBstr.dbInt(ItemInfo.Item("ITM_ID")) Then ind -= 1
                     LI.ItemCount = ind + 1
                     LI.ItemID(ind + 1) = cDBstr.dbInt(ItemInfo.Item("ITM_ID"))
                     LI.ItemWidth(ind + 1) = 15

@@ -584,7 +584,7 @@ Partial Public Class frmMain
         Dim nd(3) As TreeNode
         Dim fld(3) As String
         Dim sWhere As String
-        Dim sKana As String = "ぁかさたなはまゃらゎ"
+        Dim sKana As String = "ぁかさたなはまゃらゎゔ"
         Dim sName As String = "あかさたなはまやらわ"
         Try
             If cmbBunrui.SelectedIndex < 0 Then Exit Sub
@@ -596,7 +596,7 @@ Partial Public Class frmMain
             If cmbBunrui.SelectedIndex = 0 Then
                 For i As Integer = 0 To 9
                     nd(1) = root.Nodes.Add(Mid(sName, i + 1, 1) & "行")
-                    nd(1).Tag = "M_NAMEKANA >= '" & Mid(sKana, i + 1, 1) & "'" & IIf(i < 9, " AND M_NAMEKANA < '" & Mid(sKana, i + 2, 1) & "'", "")
+                    nd(1).Tag = "M_NAMEKANA >= '" & Mid(sKana, i + 1, 1) & "' AND M_NAMEKANA < '" & Mid(sKana, i + 2, 1) & "'"
                 Next
             Else
                 cmd = gDB.DB.CreateCommand()

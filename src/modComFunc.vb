@@ -205,7 +205,7 @@ Module modComFunc
             Dim FNam As String = IO.Path.GetTempFileName()
             FPat = IO.Path.GetDirectoryName(FNam)
             'フルパスにするには一旦ファイル操作をする必要あり
-            NNam = CutType(FNam) & "." & Extract
+            NNam = IO.Path.GetFileNameWithoutExtension(FNam) & "." & Extract
             My.Computer.FileSystem.RenameFile(FNam, NNam)
             FNam = FPat & "\" & NNam
             oIcon = Drawing.Icon.ExtractAssociatedIcon(FNam)

@@ -1317,11 +1317,11 @@ Module modWDBFunc
         Dim iID As Integer
 
         Try
-            ' A row of 0 or less means "use the selection", so row 0 cannot be requested directly.
+            ' A negative row means "use the selection".
             ' Returns -1 for an empty grid, no selection, or an ID that is not positive. After an
             ' exception the message is shown and 0 is returned.
             If tg.MaxRow = 0 Then Return -1
-            If row <= 0 Then
+            If row < 0 Then
                 iRow = GetSelectRow(tg)
             Else
                 iRow = row

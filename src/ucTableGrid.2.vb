@@ -603,8 +603,7 @@ Partial Public Class ucTableGrid
             elsList.EditState = False
             '*****  検索条件部作成
             elsFind.CellRange = New Range(0, 0, 11, 9)
-            ' Only styles are cleared, so text already entered in the search cells stays.
-            elsFind.Clear(elsFind.CellRange, DataTransferMode.Style)
+            elsFind.Clear(elsFind.CellRange)
             ' Columns 1 to 11 get a plain text editor and are disabled until a search item is
             ' chosen in column 0.
             elsFind.CellRange = New Range(1, 0, 11, 9)

@@ -90,11 +90,11 @@ Namespace GrapeCity.Win.ElTabelle.Editors
         End Function
     End Class
 
-    ''' <summary>Value is 1 or 0 (a Boolean from a data source also works); Text is "True" or "False".</summary>
+    ''' <summary>Value is 1 or 0 (a Boolean from a data source also works); Text is "True" or "False", or "" while the cell has no value.</summary>
     Public Class CheckBoxEditor
         Inherits EditorBase
         Friend Overrides Function Disp(v As Object) As String
-            Return (v & "" <> "" AndAlso CBool(v)).ToString
+            Return If(v & "" = "", "", CBool(v).ToString)
         End Function
         Friend Overrides Function Parse(t As String) As Object
             Return If(Val(t) <> 0 OrElse LCase(t) = "true", 1, 0)

@@ -646,7 +646,7 @@ Namespace GrapeCity.Win.ElTabelle
             If ime IsNot Nothing Then cb.ImeMode = ime
             cb.Items.Clear()
             For Each it As ListItemBase In sc.Items
-                cb.Items.Add(it.Content)
+                cb.Items.Add(it.Content & "")
             Next
             cb.SelectedIndex = cb.FindStringExact(initialFormattedValue & "")
             If sc.Editable Then cb.Text = initialFormattedValue & ""
