@@ -534,6 +534,7 @@ Partial Public Class frmMain
             tgMain.elsList.Focus()
             GetItemInfo(myItem, 0)
             iCount = 0
+            pMLItem.FindCount = 0
 
             For i As Integer = 0 To 9
                 If tgMain(i) <> "" Then

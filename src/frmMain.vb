@@ -801,7 +801,7 @@ Partial Public Class frmMain
                 For i As Integer = 1 To UBound(SRow)
                     sLabel = ""
                     For c As Integer = 1 To tgMain.elsList.MaxColumns - 1
-                        If tgMain.elsList.Columns(c).Width > 0 And tgMain.elsList.Columns(c).Tag <> ucTableGrid.FTYPE.TBtn And tgMain.elsList(c, SRow(i)).Text <> "" Then
+                        If tgMain.elsList.Columns(c).Width > 0 And tgMain.elsList.Columns(c).Tag < ucTableGrid.FTYPE.TBit And tgMain.elsList(c, SRow(i)).Text <> "" Then
                             sLabel = sLabel & IIf(sLabel = "", "", vbLf) & tgMain.elsList(c, SRow(i)).Text
                         End If
                     Next

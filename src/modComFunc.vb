@@ -372,7 +372,7 @@ Module modComFunc
         Try
             If Len(FullName) > 0 Then
                 Dim WS As String
-                WS = Right(FullName, Len(FullName) - InStrRev(FullName, "\"))
+                WS = Right(FullName, Len(FullName) - Math.Max(InStrRev(FullName, "\"), InStrRev(FullName, "/")))
                 If InStrRev(WS, ".") > 0 Then
                     CutType = Left(WS, InStrRev(WS, ".") - 1)
                 Else

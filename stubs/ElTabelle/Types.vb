@@ -268,7 +268,8 @@ Namespace GrapeCity.Win.ElTabelle
         End Property
         Public WriteOnly Property Font As Font
             Set(v As Font)
-                If IsCol Then S.ColumnHeadersDefaultCellStyle.Font = v Else S.RowHeadersDefaultCellStyle.Font = v
+                ' the header row grows to the font: a caption taller than its row is not drawn at all
+                If IsCol Then S.ColumnHeadersDefaultCellStyle.Font = v : S.ColumnHeadersHeight = Math.Max(S.ColumnHeadersHeight, v.Height + 6) Else S.RowHeadersDefaultCellStyle.Font = v
             End Set
         End Property
     End Class

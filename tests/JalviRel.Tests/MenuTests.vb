@@ -1,0 +1,260 @@
+' frmMain's other menus: saved searches, database settings, options, the list windows, bulk input,
+' reports and the Excel outputs, with the record and history forms' own Excel cards.
+Imports System.Reflection
+Imports System.Windows.Forms
+
+Public Class MenuTests
+
+    ' A new data file holding the main records named, and the main window on it.
+    Private Function StartWith(ByVal ParamArray names() As String) As frmMain
+        Dim frm As frmMain = StartMain(CopyNew())
+        For Each s As String In names
+            Exec("INSERT INTO T_MainInfo (M_NAME) VALUES ('" & s & "')")
+        Next
+        frm.tsbUpdate.PerformClick()
+        Return frm
+    End Function
+
+    Private Sub Exec(ByVal sql As String)
+        Dim cmd = gDB.DB.CreateCommand()
+        cmd.CommandText = sql
+        cmd.ExecuteNonQuery()
+    End Sub
+
+    ' Runs act and opens the books the Excel and printer stand-ins wrote (they print their paths).
+    Private Function Books(ByVal act As Action, Optional ByVal answer As Func(Of Form, Boolean) = Nothing) As List(Of SpreadsheetGear.IWorkbook)
+        Dim sw As New StringWriter, old As TextWriter = Console.Out
+        Console.SetOut(sw)
+        Try
+            Assert.Empty(Answering(act, answer))
+        Finally
+            Console.SetOut(old)
+        End Try
+        Return sw.ToString.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) SpreadsheetGear.Factory.GetWorkbook(s.Trim)).ToList
+    End Function
+
+    ' Answers Mono's form f of one of dlgs as a user does: the file type, the name, then Open or Save.
+    Private Function PickFile(ByVal f As Form, ByVal dlgs() As FileDialog, ByVal iFilter As Integer, ByVal sPath As String) As Boolean
+        Dim fl As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim fd As FileDialog = dlgs.FirstOrDefault(Function(d) GetType(FileDialog).GetField("form", fl).GetValue(d) Is f)
+        If fd Is Nothing Then Return False
+        DirectCast(GetType(FileDialog).GetField("fileTypeComboBox", fl).GetValue(fd), ComboBox).SelectedIndex = iFilter - 1
+        DirectCast(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(fd), ComboBox).Text = sPath
+        DirectCast(GetType(FileDialog).GetField("openSaveButton", fl).GetValue(fd), Button).PerformClick()
+        Return True
+    End Function
+
+    Private Function SaveViewAs(ByVal f As Form, ByVal sName As String) As Boolean
+        If TypeOf f IsNot frmSaveView Then Return False
+        Dim fs As frmSaveView = f
+        fs.txtSName.Text = sName
+        fs.btnOK.PerformClick()
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub SavedSearch_RestoresItsConditionsAndColumns()
+        Dim frm As frmMain = StartWith("山田", "鈴木")
+        frm.tgMain(0) = "M_NAME"
+        frm.tgMain.AgrWord(0) = "山田"
+        frm.tsbSExec.PerformClick()
+        Assert.Empty(Answering(Sub() frm.MMSave.PerformClick(), Function(f) SaveViewAs(f, "山田さん")))
+        ' dropping ふりがな from the list also clears the conditions
+        Answering(Sub() frm.tsItemMain.PerformClick(),
+                  Function(f)
+                      If TypeOf f IsNot frmViewItem Then Return False
+                      Dim fv As frmViewItem = f
+                      fv.lvLeft.Items(1).Selected = True
+                      fv.btnOut.PerformClick()
+                      fv.btnOK.PerformClick()
+                      Return True
+                  End Function)
+        Assert.Equal(2, frm.tgMain.DispItemCount)
+        Assert.Equal(2, frm.tgMain.MaxRow)
+
+        Assert.Empty(Answering(Sub() frm.MMRead.PerformClick(), Function(f) SaveViewAs(f, "山田さん")))
+        Assert.Equal({"", "名前", "ふりがな"}, Enumerable.Range(1, frm.tgMain.DispItemCount).Select(Function(i) frm.tgMain.DispItemDispName(i)))
+        Assert.Equal("山田", frm.tgMain.AgrWord(0))
+        Assert.Equal(1, frm.tgMain.MaxRow)
+        frm.Close()
+    End Sub
+
+    ' Adds a main field of type iType through データベース設定 as a user does.
+    Private Sub AddField(ByVal frm As frmMain, ByVal sName As String, ByVal iType As Integer)
+        Answering(Sub() frm.MMItem.PerformClick(),
+                  Function(f)
+                      If TypeOf f Is frmDBItem Then
+                          DirectCast(f, frmDBItem).txtName.Text = sName
+                          DirectCast(f, frmDBItem).cmbType.SelectedIndex = iType
+                          DirectCast(f, frmDBItem).btnOK.PerformClick()
+                      ElseIf TypeOf f Is frmDBconf Then
+                          If f.Tag Is Nothing Then
+                              f.Tag = 1
+                              f.BeginInvoke(New Action(Sub()
+                                                           DirectCast(f, frmDBconf).btnMNew.PerformClick()
+                                                           DirectCast(f, frmDBconf).btnClose.PerformClick()
+                                                       End Sub))
+                          End If
+                      Else
+                          Return False
+                      End If
+                      Return True
+                  End Function)
+    End Sub
+
+    <Fact>
+    Public Sub NewItemField_IsOneListColumn_AlsoAfterARestart()
+        Dim sPath As String = CopyNew()
+        Dim frm As frmMain = StartMain(sPath)
+        AddField(frm, "住所", 0)
+        For Each bRestart As Boolean In {False, True}
+            If bRestart Then frm.Close() : frm = StartMain(sPath)
+            Assert.Equal(1, Enumerable.Range(1, frm.tgMain.DispItemCount).Count(Function(i) frm.tgMain.DispItemDispName(i) = "住所"))
+        Next
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Options_SetTheListsUpAgain()
+        Dim frm As frmMain = StartWith("山田")
+        Answering(Sub() frm.MMOption.PerformClick(),
+                  Function(f)
+                      If TypeOf f IsNot frmOption Then Return False
+                      Dim fo As frmOption = f
+                      fo.cmbFS.Text = "16"
+                      fo.txtRH.Text = "40"
+                      fo.btnOK.PerformClick()
+                      Return True
+                  End Function)
+        Assert.Equal(16.0F, frm.tgMain.FontSize)
+        Assert.Equal(40, frm.tgRel.RowHeight)
+        gV_LIST_FS = 12
+        gV_LIST_RH = 30
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub HistoryFileAndSharedFileWindows_ListTheirRows()
+        Dim frm As frmMain = StartWith("山田")
+        Exec("INSERT INTO T_MainRelationInfo (M_ID, R_DATE) VALUES (1, '2024/05/10')")
+        Exec("INSERT INTO T_RefFile (M_ID, F_FileName) VALUES (1, '" & CopyNew() & "')")
+        Exec("INSERT INTO T_RefFile (F_FileName) VALUES ('" & CopyNew() & "')")
+        frm.MMRelShow.PerformClick()
+        frm.MMFileShow.PerformClick()
+        frm.MMComFile.PerformClick()
+        Assert.Equal(1, Application.OpenForms.OfType(Of frmRelationList).Single().tgRel.MaxRow)
+        Assert.Equal(1, Application.OpenForms.OfType(Of frmFileList).Single().tgFile.MaxRow)
+        Assert.Equal(1, Application.OpenForms.OfType(Of frmComFile).Single().ucFile.lstFile.Items.Count)
+        frm.Close()
+    End Sub
+
+    ' Runs the bulk input mi on the file sPath (file type iFilter) as a user does, and returns what
+    ' the screen reports at the end.
+    Private Function BulkInput(ByVal mi As ToolStripMenuItem, ByVal iFilter As Integer, ByVal sPath As String) As String
+        Dim fg As frmGroupInp = Nothing
+        Dim sRes As String = Nothing
+        Answering(Sub() mi.PerformClick(),
+                  Function(f)
+                      If TypeOf f Is frmMainKeySelect Then
+                          DirectCast(f, frmMainKeySelect).lvMain.Items(0).Checked = True
+                          DirectCast(f, frmMainKeySelect).btnOK.PerformClick()
+                      ElseIf TypeOf f Is frmGroupInp Then
+                          If fg Is Nothing Then
+                              fg = f
+                              f.BeginInvoke(New Action(Sub()
+                                                           fg.tsbRead.PerformClick()
+                                                           fg.tsbSave.PerformClick()
+                                                           fg.tsbClose.PerformClick()
+                                                       End Sub))
+                          End If
+                      ElseIf TypeOf f Is frmSelectXls Then
+                          DirectCast(f, frmSelectXls).btnRead.PerformClick()
+                      ElseIf TypeOf f Is frmErrMsg Then
+                          sRes = DirectCast(f, frmErrMsg).txtMsg.Text
+                          DirectCast(f, frmErrMsg).btnOK.PerformClick()
+                      Else
+                          Return fg IsNot Nothing AndAlso PickFile(f, {fg.OpenFileDialog1}, iFilter, sPath)
+                      End If
+                      Return True
+                  End Function)
+        Return sRes
+    End Function
+
+    <Fact>
+    Public Sub BulkInput_AddsTheRowsOfACsvAndAnXls_AndReportsARowInError()
+        Dim frm As frmMain = StartWith("山田")
+        AddField(frm, "会員", 5)   ' the blank rows' check boxes are no data
+        Dim sCsv As String = Path.Combine(Path.GetTempPath(), System.Guid.NewGuid().ToString("N") & ".csv")
+        File.WriteAllText(sCsv, "鈴木,すずき,1" & vbCrLf & "佐藤,さとう,0" & vbCrLf, Text.Encoding.GetEncoding("Shift_JIS"))
+        Dim sXls As String = Path.ChangeExtension(sCsv, "xls")
+        Dim bk As SpreadsheetGear.IWorkbook = SpreadsheetGear.Factory.GetWorkbook()
+        bk.ActiveSheet.Cells(0, 0).Value = "田中"
+        bk.SaveAs(sXls, SpreadsheetGear.FileFormat.Excel8)
+
+        Assert.Equal("2件のﾃﾞｰﾀが正常に登録されました。", BulkInput(frm.MMInp_M, 2, sCsv))
+        Assert.Equal("1件のﾃﾞｰﾀが正常に登録されました。", BulkInput(frm.MMInp_M, 1, sXls))
+        Assert.Equal(4, frm.tgMain.MaxRow)
+        Assert.Equal("田中", frm.tgMain.elsList(2, 0).Text)
+
+        File.WriteAllText(sCsv, "山田,2024/05/10" & vbCrLf & "木村,2024/05/11" & vbCrLf, Text.Encoding.GetEncoding("Shift_JIS"))
+        Assert.Contains("2行目のメイン項目が見つかりません。", BulkInput(frm.MMInp_R, 2, sCsv))
+        Assert.Equal(0L, gDB.GetRecCount("SELECT * FROM T_MainRelationInfo"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Report_FillsMainAndHistorySheetsFromTheRecord()
+        Dim frm As frmMain = StartWith("山田")
+        Exec("INSERT INTO T_MainRelationInfo (M_ID, R_DATE) VALUES (1, '2024/05/10')")
+        ' the 顧客カード template as 帳票エクセルテンプレート作成 makes it (template\ is not beside the test host)
+        Dim sTpl As String = Path.Combine(Path.GetTempPath(), System.Guid.NewGuid().ToString("N") & ".xls")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "template", "report.xls"), sTpl)
+        Dim bk As SpreadsheetGear.IWorkbook = SpreadsheetGear.Factory.GetWorkbook(sTpl)
+        bk.ProtectStructure = False
+        For Each ws As SpreadsheetGear.IWorksheet In bk.Worksheets.Cast(Of SpreadsheetGear.IWorksheet).ToList
+            If ws.Name = "顧客カード" Then ws.Name = "帳票出力" Else If ws.Name <> "メイン情報" And ws.Name <> "対応履歴" Then ws.Delete()
+        Next
+        bk.Save()
+        Dim fo As frmOutputExcel = Nothing
+        Answering(Sub() frm.MMOutputExcel.PerformClick(),
+                  Function(f)
+                      If TypeOf f Is frmOutputExcel Then
+                          If fo Is Nothing Then
+                              fo = f
+                              f.BeginInvoke(New Action(Sub()
+                                                           fo.btnMNew.PerformClick()
+                                                           fo.btnClose.PerformClick()
+                                                       End Sub))
+                          End If
+                          Return True
+                      End If
+                      Return fo IsNot Nothing AndAlso PickFile(f, {fo.OpenFileDialog1}, 1, sTpl)
+                  End Function)
+
+        Dim wb = Books(Sub() frm.MI_OUTPUT.DropDownItems(0).PerformClick(),
+                       Function(f)
+                           If TypeOf f IsNot frmOutputSelect Then Return False
+                           DirectCast(f, frmOutputSelect).rdoOut1.Checked = True
+                           DirectCast(f, frmOutputSelect).btnOK.PerformClick()
+                           Return True
+                       End Function).Single()
+        Assert.Equal({"名前", "山田"}, {wb.Worksheets("メイン情報").Cells(1, 0).Text, wb.Worksheets("メイン情報").Cells(1, 1).Text})
+        Assert.Equal({"対応日", "2024/05/10"}, {wb.Worksheets("対応履歴").Cells(0, 0).Text, wb.Worksheets("対応履歴").Cells(1, 0).Text})
+        Assert.Equal("山田", wb.Worksheets("帳票出力").Cells(4, 1).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AddressLabels_LayTheSelectedRecordsOutTwoARow()
+        Dim frm As frmMain = StartWith("山田", "鈴木", "佐藤")
+        Exec("UPDATE T_MainInfo SET M_NAMEKANA = 'すずき' WHERE M_ID = 2")
+        frm.tsbUpdate.PerformClick()
+        For Each r As DataGridViewRow In DirectCast(frm.tgMain.elsList, DataGridView).Rows
+            r.Selected = r.Index > 0
+        Next
+        Dim wb = Books(Sub() frm.MI_Atena.PerformClick()).Single()
+        Assert.Equal({"鈴木" & vbLf & "すずき", "山田"}, {wb.ActiveSheet.Cells(0, 0).Text, wb.ActiveSheet.Cells(0, 1).Text})
+        Assert.Equal("", wb.ActiveSheet.Cells(1, 0).Text)
+        frm.Close()
+    End Sub
+End Class
