@@ -564,12 +564,9 @@ Partial Public Class frmMain
             Loop
             dr.Close()
 
-            If idx >= cmbBunrui.Items.Count Then idx = 0
-            If cmbBunrui.SelectedIndex = idx Then
-                cmbBunrui_SelectedIndexChanged(cmbBunrui, EventArgs.Empty)
-            Else
-                cmbBunrui.SelectedIndex = idx
-            End If
+            ' Clearing the items left no selection, so selecting builds the tree.
+            If idx < 0 Or idx >= cmbBunrui.Items.Count Then idx = 0
+            cmbBunrui.SelectedIndex = idx
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, APPNAME)
         Finally
