@@ -113,7 +113,6 @@ Partial Class frmChPass
         '
         'btnChPass
         '
-        Me.btnChPass.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnChPass.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.btnChPass.Location = New System.Drawing.Point(201, 197)
         Me.btnChPass.Margin = New System.Windows.Forms.Padding(4)

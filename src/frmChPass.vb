@@ -58,6 +58,7 @@ Public Class frmChPass
                 Me.DialogResult = System.Windows.Forms.DialogResult.None
                 Return
             End If
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         End Try

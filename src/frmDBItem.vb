@@ -138,8 +138,7 @@ Public Class frmDBItem
                 msg = "項目名称が入力されていません。"
                 MsgBox(msg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "ワイドベース")
                 txtName.Focus()
-                ' btnOK carries DialogResult.OK, so resetting it here keeps the dialog open after
-                ' a failed check.
+                ' The dialog stays open: DialogResult becomes OK only once the item is filled in below.
                 Me.DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
@@ -165,6 +164,7 @@ Public Class frmDBItem
                     ItemInfo.pListItem(idx) = Me.eltList(0, idx - 1).Text
                 End If
             Next
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "ワイドベース")
         End Try

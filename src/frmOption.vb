@@ -53,8 +53,7 @@ Public Class frmOption
             If sMsg <> "" Then
                 MsgBox(sMsg, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "ワイドベース")
                 cmbFS.Focus()
-                ' btnOK carries DialogResult.OK, so without resetting it to None the dialog would
-                ' close and the rejected value would be stored.
+                ' The dialog stays open: DialogResult becomes OK only once every check has passed.
                 Me.DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
@@ -73,6 +72,7 @@ Public Class frmOption
                 Me.DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
+            Me.DialogResult = Windows.Forms.DialogResult.OK
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")

@@ -107,11 +107,11 @@ Public Function ShowForm(ByRef iOut As Integer, ByRef sPrinter As String) As Boo
 
             If sMsg <> "" Then
                 MsgBox(sMsg, MsgBoxStyle.Exclamation, "ワイドベース")
-                ' btnOK closes the dialog with OK on its own, so resetting DialogResult to None
-                ' keeps it open until a printer is chosen.
+                ' The dialog stays open until a printer is chosen: DialogResult becomes OK only below.
                 Me.DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
+            Me.DialogResult = Windows.Forms.DialogResult.OK
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")

@@ -7,7 +7,6 @@ Public Class frmSaveView
     Private pCN As OleDbConnection
     Private pWType As WTYPE
     Private pListType As Integer
-    Private pCancel As Boolean = False
 
     Public Sub New()
         MyBase.New()
@@ -85,7 +84,7 @@ Public Class frmSaveView
                 Dim myLVitem As ListViewItem
                 Dim msg As String
                 ' In save mode a blank name keeps the dialog open without any message.
-                If Trim(txtSName.Text) = "" Then pCancel = True : Exit Sub
+                If Trim(txtSName.Text) = "" Then Exit Sub
 
                 For Each myLVitem In lvMain.Items()
                     ' The comparison is case-sensitive and uses the untrimmed text, while SaveName
@@ -93,11 +92,9 @@ Public Class frmSaveView
                     If myLVitem.Text = txtSName.Text Then
                         msg = "既に「" & myLVitem.Text & "」は存在します。上書きしますか？"
                         If MsgBox(msg, MsgBoxStyle.OkCancel, "ワイドベース") = MsgBoxResult.Cancel Then
-                            pCancel = True
                             Exit Sub
                         Else
-                            ' Accepting the overwrite leaves pCancel False, so the dialog closes
-                            ' with OK.
+                            ' Accepting the overwrite closes the dialog with OK.
                             Exit For
                         End If
                     End If
@@ -114,10 +111,10 @@ Public Class frmSaveView
                 If myFound = False Then
                     msg = "呼び出す登録名が選択されていません。"
                     MsgBox(msg, MsgBoxStyle.OkOnly, "ワイドベース")
-                    pCancel = True
                     Exit Sub
                 End If
             End If
+            Me.DialogResult = Windows.Forms.DialogResult.OK
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
@@ -128,19 +125,6 @@ Public Class frmSaveView
         Try
             txtSName.Focus()
             txtSName.SelectAll()
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' Clicking OK closes the form through its DialogResult, so btnOK_Click sets pCancel to keep
-    ''' the dialog open. The flag is cleared here so that the next close attempt goes through.
-    ''' </summary>
-    Private Sub frmFindSave_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Try
-            e.Cancel = pCancel
-            pCancel = False
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         End Try
@@ -161,7 +145,7 @@ Public Class frmSaveView
 
     Private Sub lvMain_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvMain.DoubleClick
         Try
-            ' Runs the same checks as OK, and the dialog closes with OK unless they set pCancel.
+            ' Runs the same checks as OK, and the dialog closes with OK unless they refuse the name.
             btnOK.PerformClick()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")

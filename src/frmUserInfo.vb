@@ -123,6 +123,7 @@ Public Class frmUserInfo
                 DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
+            DialogResult = Windows.Forms.DialogResult.OK
 
         Catch ex As Exception
 

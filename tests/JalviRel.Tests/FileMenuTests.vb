@@ -31,22 +31,26 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
-    Public Sub PasswordSetWithChPass_IsThenRequiredByLogin()
+    Public Sub PasswordSetWithChPass_AfterARefusedConfirmation_IsThenRequiredByLogin()
         Dim sPath As String = CopyNew()
         Dim frm As frmMain = StartMain(sPath)
+        ' The dialog stays open after the refused confirmation, so the second answer fills in only
+        ' the confirmation and the password typed first is the one saved.
+        Dim typed As New Queue(Of String)({"pw2", "pw1"})
         Dim msgs As List(Of String) = Answering(Sub() frm.MMChangePassWD.PerformClick(),
                                                 Function(f)
-                                                    If TypeOf f IsNot frmChPass Then Return False
+                                                    If TypeOf f IsNot frmChPass Or typed.Count = 0 Then Return False
+                                                    If Application.OpenForms.Cast(Of Form)().Any(AddressOf IsMessage) Then Return True
                                                     Dim fc As frmChPass = f
-                                                    fc.txtPassWD.Text = "pw1"
-                                                    fc.txtPassWD2.Text = "pw1"
-                                                    fc.btnChPass.PerformClick()
+                                                    If typed.Count = 2 Then fc.txtPassWD.Text = "pw1"
+                                                    fc.txtPassWD2.Text = typed.Dequeue()
+                                                    fc.BeginInvoke(New Action(AddressOf fc.btnChPass.PerformClick))
                                                     Return True
                                                 End Function)
-        Assert.Equal("新しいパスワードに更新されました。", msgs.Single())
+        Assert.Equal({"新規パスワードと確認用のパスワードの文字が一致しません。", "新しいパスワードに更新されました。"}, msgs)
         frm.MMClose.PerformClick()
 
-        Dim typed As New Queue(Of String)({"bad", "pw1"})
+        typed = New Queue(Of String)({"bad", "pw1"})
         msgs = Answering(Sub() CallPrivate(frm, "OpenJalviRel", sPath),
                          Function(f)
                              If TypeOf f IsNot frmLogin Or typed.Count = 0 Then Return False
