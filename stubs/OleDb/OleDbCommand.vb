@@ -31,7 +31,7 @@ Namespace Global.System.Data.OleDb
 
         Private Function NewCommand() As SqliteCommand
             Dim c As SqliteCommand = pCN.Inner.CreateCommand()
-            c.CommandText = ToSqlite(CommandText)
+            c.CommandText = ToSqlite(CommandText, c)
             c.CommandTimeout = CommandTimeout
             If Transaction IsNot Nothing Then c.Transaction = Transaction.Inner
             For Each p As OleDbParameter In Parameters
@@ -42,14 +42,20 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ' The Jet SQL the program sends that SQLite reads otherwise or not at all.
-        Private Function ToSqlite(ByVal sql As String) As String
+        Private Function ToSqlite(ByVal sql As String, ByVal c As SqliteCommand) As String
             Const O As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
             Dim m As Match = Regex.Match(sql, "^\s*SELECT\s+TOP\s+(\d+)\s+(.*)$", O)
             If m.Success Then Return "SELECT " & m.Groups(2).Value & " LIMIT " & m.Groups(1).Value
             m = Regex.Match(sql, "^\s*DROP\s+INDEX\s+(\w+)\s+ON\s+\w+\s*$", O)
             If m.Success Then Return "DROP INDEX " & m.Groups(1).Value
-            m = Regex.Match(sql, "^\s*ALTER\s+TABLE\s+(\w+)\s+ADD\s+CONSTRAINT\s+(\w+)\s+PRIMARY\s+KEY\s+CLUSTERED\s*(\(.*\))\s*$", O)
+            m = Regex.Match(sql, "^\s*ALTER\s+TABLE\s+([\w\[\]]+)\s+ADD\s+CONSTRAINT\s+([\w\[\]]+)\s+PRIMARY\s+KEY\s+CLUSTERED\s*(\(.*\))\s*$", O)
             If m.Success Then Return "CREATE UNIQUE INDEX " & m.Groups(2).Value & " ON " & m.Groups(1).Value & m.Groups(3).Value
+            ' Restarts the autonumber of an emptied table at 1.
+            m = Regex.Match(sql, "^\s*ALTER\s+TABLE\s+(\w+)\s+ALTER\s+COLUMN\s+\w+\s+COUNTER\s*\(1,1\)\s*$", O)
+            If m.Success Then
+                c.Parameters.AddWithValue("@name", m.Groups(1).Value)
+                Return "DELETE FROM sqlite_sequence WHERE name = ?"
+            End If
             ' A view cannot be updated: the column's own table is.
             m = Regex.Match(sql, "^\s*UPDATE\s+V_MainRelationInfo\s+SET\s+\[?(\w+)\]?(.*)\sWHERE\s(.*)$", O)
             If m.Success Then
@@ -57,8 +63,10 @@ Namespace Global.System.Data.OleDb
                 Return "UPDATE " & If(sKey = "R_ID", "T_MainRelationInfo", "T_MainInfo") & " SET [" & m.Groups(1).Value & "]" & m.Groups(2).Value &
                     " WHERE " & sKey & " IN (SELECT " & sKey & " FROM V_MainRelationInfo WHERE " & m.Groups(3).Value & ")"
             End If
-            ' New text columns compare without case, new Yes/No columns hold No, as in Jet.
+            ' New text columns compare without case, new Yes/No columns hold No, an IDENTITY column numbers
+            ' new rows, as in Jet.
             If Regex.IsMatch(sql, "^\s*(CREATE|ALTER)\s+TABLE\s", O) Then
+                sql = Regex.Replace(sql, "\bINT\s+IDENTITY\(1,1\)", "INTEGER PRIMARY KEY AUTOINCREMENT", O)
                 Return Regex.Replace(sql, "\b(?:NVARCHAR\s*\(\s*\d+\s*\)|TEXT\s*\(\s*\d+\s*\)|MEMO|(BIT))(?!\w)",
                     Function(x) x.Value & If(x.Groups(1).Success, " NOT NULL DEFAULT 0", " COLLATE NOCASE"), O)
             End If

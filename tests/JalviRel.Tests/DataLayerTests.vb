@@ -1,4 +1,4 @@
-' The data layer through the program's own code, on a copy of the template data file New.
+' The data layer through the program's own code, on a copy of Old.wdb, a data file at DBVERSION 01.00.
 Public Class DataLayerTests
     Implements IDisposable
 
@@ -6,7 +6,7 @@ Public Class DataLayerTests
     Private ReadOnly pDB As New clsAccessCon
 
     Public Sub New()
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "New"), pPath, True)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Old.wdb"), pPath, True)
         Assert.True(pDB.DBCONN(pPath, ""))
     End Sub
 
@@ -22,7 +22,7 @@ Public Class DataLayerTests
     End Function
 
     <Fact>
-    Public Sub UpdateDB_BringsNewToCurrentVersion()
+    Public Sub UpdateDB_BringsAnOldFileToCurrentVersion()
         Assert.True(UpdateDB(pDB.DB))
         Assert.Equal("02.03", DBVersion())
         Assert.Equal(1L, pDB.GetRecCount("SELECT U_ID, U_OPTION1, U_OPTION2 FROM T_USER"))

@@ -1,5 +1,5 @@
 ' frmMain's other menus: saved searches, database settings, options, the list windows, bulk input,
-' reports and the Excel outputs, with the record and history forms' own Excel cards.
+' reports and the Excel outputs, with the record and history forms' own Excel cards, and the export to a data file.
 Imports System.Reflection
 Imports System.Windows.Forms
 
@@ -33,10 +33,10 @@ Public Class MenuTests
         Return sw.ToString.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) SpreadsheetGear.Factory.GetWorkbook(s.Trim)).ToList
     End Function
 
-    ' Answers Mono's form f of one of dlgs as a user does: the file type, the name, then Open or Save.
-    Private Function PickFile(ByVal f As Form, ByVal dlgs() As FileDialog, ByVal iFilter As Integer, ByVal sPath As String) As Boolean
+    ' Answers f, if it is the form of Mono's file dialog, as a user does: the file type, the name, then Open or Save.
+    Private Function PickFile(ByVal f As Form, ByVal iFilter As Integer, ByVal sPath As String) As Boolean
         Dim fl As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim fd As FileDialog = dlgs.FirstOrDefault(Function(d) GetType(FileDialog).GetField("form", fl).GetValue(d) Is f)
+        Dim fd As FileDialog = TryCast(f.GetType().GetField("owner", fl)?.GetValue(f), FileDialog)
         If fd Is Nothing Then Return False
         DirectCast(GetType(FileDialog).GetField("fileTypeComboBox", fl).GetValue(fd), ComboBox).SelectedIndex = iFilter - 1
         DirectCast(GetType(FileDialog).GetField("fileNameComboBox", fl).GetValue(fd), ComboBox).Text = sPath
@@ -173,7 +173,7 @@ Public Class MenuTests
                           sRes = DirectCast(f, frmErrMsg).txtMsg.Text
                           DirectCast(f, frmErrMsg).btnOK.PerformClick()
                       Else
-                          Return fg IsNot Nothing AndAlso PickFile(f, {fg.OpenFileDialog1}, iFilter, sPath)
+                          Return fg IsNot Nothing AndAlso PickFile(f, iFilter, sPath)
                       End If
                       Return True
                   End Function)
@@ -228,7 +228,7 @@ Public Class MenuTests
                           End If
                           Return True
                       End If
-                      Return fo IsNot Nothing AndAlso PickFile(f, {fo.OpenFileDialog1}, 1, sTpl)
+                      Return fo IsNot Nothing AndAlso PickFile(f, 1, sTpl)
                   End Function)
 
         Dim wb = Books(Sub() frm.MI_OUTPUT.DropDownItems(0).PerformClick(),
@@ -241,6 +241,47 @@ Public Class MenuTests
         Assert.Equal({"名前", "山田"}, {wb.Worksheets("メイン情報").Cells(1, 0).Text, wb.Worksheets("メイン情報").Cells(1, 1).Text})
         Assert.Equal({"対応日", "2024/05/10"}, {wb.Worksheets("対応履歴").Cells(0, 0).Text, wb.Worksheets("対応履歴").Cells(1, 0).Text})
         Assert.Equal("山田", wb.Worksheets("帳票出力").Cells(4, 1).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExportToWdb_KeepsRecordsAndHistory_AndTheFileTakesNewRecords()
+        Dim frm As frmMain = StartWith("山田", "鈴木", "佐藤", "田中")
+        AddField(frm, "住所", 0)
+        Exec("UPDATE T_MainInfo SET FLD1 = '東京' WHERE M_ID = 4")
+        Exec("DELETE FROM T_MainInfo WHERE M_ID = 2")
+        Exec("INSERT INTO T_MainRelationInfo (M_ID, R_DATE) VALUES (1, '2024/05/10')")
+        Exec("INSERT INTO T_MainRelationInfo (M_ID, R_DATE) VALUES (4, '2024/05/11')")
+        frm.tsbUpdate.PerformClick()
+        Assert.Empty(Answering(Sub() frm.MMSave.PerformClick(), Function(f) SaveViewAs(f, "保存")))
+
+        Dim sOut As String = Path.Combine(Path.GetTempPath(), System.Guid.NewGuid().ToString("N") & ".wdb")
+        ' ExportSQLtoMDB copies New from the program's folder, which under the test host is the host's.
+        Dim sNew As String = Path.Combine(Application.StartupPath, "New")
+        Dim bCopied As Boolean = Not File.Exists(sNew)
+        If bCopied Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "New"), sNew)
+        Dim msgs As List(Of String)
+        Try
+            msgs = Answering(Sub() frm.MM_MDBFROMSQL.PerformClick(), Function(f) PickFile(f, 1, sOut))
+        Finally
+            If bCopied Then File.Delete(sNew)
+        End Try
+        Assert.Equal("WDBファイルへのエクスポートは正常に完了しました。", msgs.Single())
+
+        ' The exported file numbers the records anew, and the history follows its record.
+        Answering(Sub() CallPrivate(frm, "OpenJalviRel", sOut))
+        Assert.Equal(3, frm.tgMain.MaxRow)
+        Assert.Contains("住所", Enumerable.Range(1, frm.tgMain.DispItemCount).Select(Function(i) frm.tgMain.DispItemDispName(i)))
+        Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainInfo WHERE M_ID = 3 AND M_NAME = '田中' AND FLD1 = '東京'"))
+        Assert.Equal(2L, gDB.GetRecCount("SELECT * FROM V_MainRelationInfo WHERE M_NAME = '山田' AND R_DATE = '2024/05/10' OR M_NAME = '田中' AND R_DATE = '2024/05/11'"))
+        Assert.Empty(Answering(Sub()
+                                   frm.tsbNewData.PerformClick()
+                                   Dim fi As frmMainInp = Application.OpenForms.OfType(Of frmMainInp)().Single()
+                                   fi.eltList(0, 0).Text = "木村"
+                                   fi.tsbSave.PerformClick()
+                                   fi.Close()
+                               End Sub))
+        Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainInfo WHERE M_ID = 4 AND M_NAME = '木村'"))
         frm.Close()
     End Sub
 
