@@ -212,6 +212,8 @@ Namespace GrapeCity.Win.ElTabelle
         End Property
         Public WriteOnly Property CellFont As Font
             Set(v As Font)
+                ' A font for the whole sheet is the grid's default cell font, so columns made later take it too.
+                If CellRange.RangeStyle = RangeStyle.All Then DefaultCellStyle.Font = v
                 SetSty("Font", v)
             End Set
         End Property
@@ -551,7 +553,8 @@ Namespace GrapeCity.Win.ElTabelle
         End Sub
 
         ' ClippingData comes first and can cancel; then the selection is copied as tab/CRLF text,
-        ' or such text is pasted from the active cell on (never past the last row or column).
+        ' or such text, its rows ending in CRLF or LF, is pasted from the active cell on (never past
+        ' the last row or column).
         Private Sub DoClip(a As ClippingAction)
             If Not AllowClipboard Then Return
             Dim e As New ClippingDataEventArgs(a, False)
@@ -567,7 +570,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Next
                 If sb.Length > 0 Then Clipboard.SetText(sb.ToString)
             Else
-                Dim lines() As String = Split(Clipboard.GetText.TrimEnd(ChrW(13), ChrW(10)), vbCrLf)
+                Dim lines() As String = Clipboard.GetText.TrimEnd(ChrW(13), ChrW(10)).Split({vbCrLf, vbLf}, StringSplitOptions.None)
                 For i As Integer = 0 To lines.Length - 1
                     Dim f() As String = Split(lines(i), vbTab)
                     For j As Integer = 0 To f.Length - 1

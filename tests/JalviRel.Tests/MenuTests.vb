@@ -128,6 +128,11 @@ Public Class MenuTests
                   End Function)
         Assert.Equal(16.0F, frm.tgMain.FontSize)
         Assert.Equal(40, frm.tgRel.RowHeight)
+        ' the cells of 名前, a text column, are drawn in the new size too
+        Dim g As DataGridView = frm.tgMain.elsList
+        Dim e As New DataGridViewCellFormattingEventArgs(2, 0, "山田", GetType(String), g.Rows(0).Cells(2).InheritedStyle)
+        CallPrivate(g, "OnCellFormatting", e)
+        Assert.Equal(16.0F, e.CellStyle.Font.Size)
         gV_LIST_FS = 12
         gV_LIST_RH = 30
         frm.Close()
@@ -148,9 +153,9 @@ Public Class MenuTests
         frm.Close()
     End Sub
 
-    ' Runs the bulk input mi on the file sPath (file type iFilter) as a user does, and returns what
-    ' the screen reports at the end.
-    Private Function BulkInput(ByVal mi As ToolStripMenuItem, ByVal iFilter As Integer, ByVal sPath As String) As String
+    ' Runs the bulk input mi on the file sPath (file type iFilter), or on sPaste pasted into its grid,
+    ' as a user does, and returns what the screen reports at the end.
+    Private Function BulkInput(ByVal mi As ToolStripMenuItem, ByVal iFilter As Integer, ByVal sPath As String, Optional ByVal sPaste As String = Nothing) As String
         Dim fg As frmGroupInp = Nothing
         Dim sRes As String = Nothing
         Answering(Sub() mi.PerformClick(),
@@ -162,7 +167,12 @@ Public Class MenuTests
                           If fg Is Nothing Then
                               fg = f
                               f.BeginInvoke(New Action(Sub()
-                                                           fg.tsbRead.PerformClick()
+                                                           If sPaste Is Nothing Then
+                                                               fg.tsbRead.PerformClick()
+                                                           Else
+                                                               Clipboard.SetText(sPaste)
+                                                               CallPrivate(fg.eltList, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
+                                                           End If
                                                            fg.tsbSave.PerformClick()
                                                            fg.tsbClose.PerformClick()
                                                        End Sub))
@@ -199,6 +209,15 @@ Public Class MenuTests
         File.WriteAllText(sCsv, "山田,2024/05/10" & vbCrLf & "木村,2024/05/11" & vbCrLf, Text.Encoding.GetEncoding("Shift_JIS"))
         Assert.Contains("2行目のメイン項目が見つかりません。", BulkInput(frm.MMInp_R, 2, sCsv))
         Assert.Equal(0L, gDB.GetRecCount("SELECT * FROM T_MainRelationInfo"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BulkInput_TakesPastedRowsEndingInLf()
+        Dim frm As frmMain = StartWith()
+        Assert.Equal("3件のﾃﾞｰﾀが正常に登録されました。", BulkInput(frm.MMInp_M, 0, "", "木村" & vbTab & "きむら" & vbLf & "高橋" & vbLf & "伊藤" & vbLf))
+        Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainInfo WHERE M_NAME = '木村' AND M_NAMEKANA = 'きむら'"))
+        Assert.Equal(3, frm.tgMain.MaxRow)
         frm.Close()
     End Sub
 
