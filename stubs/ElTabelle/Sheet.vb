@@ -438,6 +438,18 @@ Namespace GrapeCity.Win.ElTabelle
             RaiseEvent CellClick(Me, New ClickEventArgs)
         End Sub
 
+        ' A right button makes its cell current without starting an edit, which Mono's DataGridView
+        ' starts on any click on the current cell.
+        Private rightDown As Boolean
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            rightDown = e.Button = MouseButtons.Right
+            MyBase.OnMouseDown(e)
+            rightDown = False
+        End Sub
+        Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick AndAlso Not rightDown)
+        End Function
+
         Protected Overrides Sub OnCellDoubleClick(e As DataGridViewCellEventArgs)
             MyBase.OnCellDoubleClick(e)
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then RaiseEvent CellDoubleClick(Me, New ClickEventArgs)
@@ -519,6 +531,13 @@ Namespace GrapeCity.Win.ElTabelle
                 Return True
             End If
             Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        ' Mono leaves no control focused once Escape has ended an edit; the sheet takes the keys back.
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            Dim b As Boolean = MyBase.ProcessDialogKey(keyData)
+            If keyData = Keys.Escape AndAlso Not ContainsFocus Then Focus()
+            Return b
         End Function
 
         ' Only a key-down message may start an edit (Mono also asks on key-up).

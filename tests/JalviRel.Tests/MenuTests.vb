@@ -155,7 +155,7 @@ Public Class MenuTests
 
     ' Runs the bulk input mi on the file sPath (file type iFilter), or on sPaste pasted into its grid,
     ' as a user does, and returns what the screen reports at the end.
-    Private Function BulkInput(ByVal mi As ToolStripMenuItem, ByVal iFilter As Integer, ByVal sPath As String, Optional ByVal sPaste As String = Nothing) As String
+    Private Function BulkInput(ByVal mi As ToolStripMenuItem, ByVal iFilter As Integer, ByVal sPath As String, Optional ByVal sPaste As String = Nothing, Optional ByVal beforePaste As Action(Of frmGroupInp) = Nothing) As String
         Dim fg As frmGroupInp = Nothing
         Dim sRes As String = Nothing
         Answering(Sub() mi.PerformClick(),
@@ -171,6 +171,7 @@ Public Class MenuTests
                                                                fg.tsbRead.PerformClick()
                                                            Else
                                                                Clipboard.SetText(sPaste)
+                                                               If beforePaste IsNot Nothing Then beforePaste(fg)
                                                                CallPrivate(fg.eltList, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
                                                            End If
                                                            fg.tsbSave.PerformClick()
@@ -218,6 +219,26 @@ Public Class MenuTests
         Assert.Equal("3件のﾃﾞｰﾀが正常に登録されました。", BulkInput(frm.MMInp_M, 0, "", "木村" & vbTab & "きむら" & vbLf & "高橋" & vbLf & "伊藤" & vbLf))
         Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainInfo WHERE M_NAME = '木村' AND M_NAMEKANA = 'きむら'"))
         Assert.Equal(3, frm.tgMain.MaxRow)
+        frm.Close()
+    End Sub
+
+    ' 貼り付け on the context menu focuses the grid and sends Ctrl+V: an edit given up with Escape must
+    ' leave the grid the keys, and the right click on the current cell must not open its editor.
+    <Fact>
+    Public Sub BulkInput_PastesFromTheRightClickedCurrentCell_AfterAnEditGivenUpWithEscape()
+        Dim frm As frmMain = StartWith()
+        Dim bFocused As Boolean, bEditing As Boolean = True
+        Assert.Equal("2件のﾃﾞｰﾀが正常に登録されました。", BulkInput(frm.MMInp_M, 0, "", "木村" & vbTab & "きむら" & vbCrLf & "高橋" & vbCrLf,
+            Sub(fg)
+                fg.eltList.EditState = True
+                CallPrivate(fg.eltList, "ProcessDialogKey", Keys.Escape)
+                bFocused = fg.eltList.Focused
+                Dim rc As Drawing.Rectangle = fg.eltList.GetCellDisplayRectangle(0, 0, False)
+                CallPrivate(fg.eltList, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, rc.X + 5, rc.Y + 5, 0))
+                bEditing = fg.eltList.EditState
+            End Sub))
+        Assert.True(bFocused)
+        Assert.False(bEditing)
         frm.Close()
     End Sub
 
