@@ -153,8 +153,8 @@ Public Class MenuTests
         frm.Close()
     End Sub
 
-    ' Runs the bulk input mi on the file sPath (file type iFilter), or on sPaste pasted into its grid,
-    ' as a user does, and returns what the screen reports at the end.
+    ' Runs the bulk input mi on the file sPath (file type iFilter), or on sPaste pasted into its grid
+    ' after beforePaste, as a user does, and returns what the screen reports at the end.
     Private Function BulkInput(ByVal mi As ToolStripMenuItem, ByVal iFilter As Integer, ByVal sPath As String, Optional ByVal sPaste As String = Nothing, Optional ByVal beforePaste As Action(Of frmGroupInp) = Nothing) As String
         Dim fg As frmGroupInp = Nothing
         Dim sRes As String = Nothing
