@@ -220,9 +220,14 @@ Public MustInherit Class cDbData
                             Return True
                         End If
                     Else
-                        If pRecData(Indexer).Value <> pRecData(Indexer).ValueOrg Then
+                        Try
+                            If pRecData(Indexer).Value <> pRecData(Indexer).ValueOrg Then
+                                Return True
+                            End If
+                        Catch ex As Exception
+                            ' Values that cannot be compared, such as "" against a number, differ.
                             Return True
-                        End If
+                        End Try
                     End If
                 Next
                 Return False

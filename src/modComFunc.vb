@@ -651,7 +651,7 @@ Module modComFunc
         Dim st As String
         Try
             st = strString
-            If InStr(st, Chr(13) & Chr(10)) > 0 Then
+            If InStr(st, Chr(13) & Chr(10)) > 0 Or InStr(st, Chr(34)) > 0 Then
                 st = Replace(st, Chr(13) & Chr(10), Chr(10))
                 st = Replace(st, Chr(34), Chr(34) & Chr(34))
                 st = Chr(34) & st & Chr(34)

@@ -55,6 +55,30 @@ Public Class MainWindowTests
             End Sub))
         Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainInfo WHERE M_NAME = 'O''Neil'"))
 
+        ' an edit undone in the list brings back a name with double quotes
+        For Each s As String In {"Say ""hi""", "x"}
+            frm.tgMain.elsList.EditState = True
+            frm.tgMain.elsList.EditingControl.Text = s
+            frm.tgMain.elsList.EditState = False
+        Next
+        frm.tgMain.Undo()
+        Assert.Equal("Say ""hi""", frm.tgMain.elsList(2, 0).Text)
+
+        ' a number cleared in the form is a change: closing asks, and Yes saves it
+        Run("ALTER TABLE T_MainInfo ADD FLD3 DOUBLE")
+        Run("INSERT INTO SYS_ItemInfo (ITM_KIND, ITM_NAME, ITM_TYPE, ITM_FIELD, ITM_ORDER) VALUES (0, '件数', 1, 'FLD3', 3)")
+        Run("UPDATE T_MainInfo SET FLD3 = 5")
+        Answering(Sub()
+                      CallPrivate(frm.tgMain.elsList, "OnCellClick", New DataGridViewCellEventArgs(1, 0))
+                      Opened(Of frmMainInp)().eltList(0, 2).Text = ""
+                      Opened(Of frmMainInp)().Close()
+                  End Sub,
+                  Function(f)
+                      If IsMessage(f) Then f.DialogResult = DialogResult.Yes
+                      Return IsMessage(f)
+                  End Function)
+        Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainInfo WHERE FLD3 IS NULL"))
+
         Dim r = frm.tgMain.elsList.GetCellDisplayRectangle(2, 0, False)
         CallPrivate(frm.tgMain, "elsList_MouseClick", frm.tgMain.elsList, New MouseEventArgs(MouseButtons.Right, 1, r.X + 2, r.Y + 2, 0))
         Assert.True(frm.CMenuMain.Visible And frm.MI_MOPEN.Enabled)
