@@ -330,8 +330,8 @@ Public Class cDBstr
                             End If
                         End If
                     Case Else
-                        ' Unlisted types are inserted as plain text, without quotes or escaping.
-                        SetDB = CStr(dataXX)
+                        ' Unlisted types are inserted as quoted text, as the String overload does.
+                        SetDB = SetDB(CStr(dataXX))
                 End Select
             Else
                 If dType = "Boolean" Then
@@ -367,7 +367,7 @@ Public Class cDBstr
             ElseIf FR = "R" Then
                 strLikeDB = "'%" & StrXX & "'"
             Else
-                strLikeDB = "'" & Replace(dataXX, "'", "''") & "'"
+                strLikeDB = "'" & StrXX & "'"
             End If
             'ユニコードSQL関数で対応 [2014/06/14]
             If gUniCodeSQL = True Then

@@ -15,22 +15,23 @@ Public Class clsSQLCon
     ''   機能      : DB接続
     ''-----------------------------------------
     Public Function DBCONN(ByVal Sever As String, ByVal DBName As String, ByVal User As String, ByVal Pass As String, ByRef sERR As String) As Boolean
-        Dim strCon As String
+        Dim strCon As New System.Data.Common.DbConnectionStringBuilder
         Try
-            strCon = "Provider=SQLOLEDB"
-            strCon = strCon & ";Data Source=" & Sever
+            ' The builder quotes values holding ; ' " or =, so such a password is passed whole.
+            strCon("Provider") = "SQLOLEDB"
+            strCon("Data Source") = Sever
             ' With an empty name, the server opens the login's default database.
             If DBName <> "" Then
-                strCon = strCon & ";Initial Catalog=" & DBName
+                strCon("Initial Catalog") = DBName
             End If
-            strCon = strCon & ";User ID=" & User
-            strCon = strCon & ";Password=" & Pass
+            strCon("User ID") = User
+            strCon("Password") = Pass
 
             ' With 0 or less, no timeout is set and the provider default applies.
             If ConTimeOut > 0 Then
-                strCon = strCon & ";Connect Timeout=" & CStr(ConTimeOut)
+                strCon("Connect Timeout") = CStr(ConTimeOut)
             End If
-            pCN.ConnectionString = strCon
+            pCN.ConnectionString = strCon.ConnectionString
             pCN.Open()
             DBCONN = True
         Catch ex As Exception
