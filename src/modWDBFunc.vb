@@ -50,7 +50,7 @@ Module modWDBFunc
             RD = CMD.ExecuteReader
 
             Dim i As Integer = 0
-            Dim pIID(0) As Integer
+            Dim pIID(-1) As Integer
             While RD.Read
                 ReDim Preserve pIID(i)
                 pIID(i) = dbInt(RD("ITM_ID"))
@@ -61,6 +61,8 @@ Module modWDBFunc
             ' queries on the same connection.
             RD.Close()
 
+            ' A kind with no items gives an empty array, not Nothing.
+            ReDim pIInfo(UBound(pIID))
             For i = 0 To UBound(pIID)
                 ReDim Preserve pIInfo(i)
                 pIInfo(i) = New clsItemInfo
@@ -929,7 +931,7 @@ Module modWDBFunc
                         End If
 
                         Dim hStr As String
-                        hStr = elt.ColumnHeaders.Item(iMem).Caption
+                        hStr = elt.RowHeaders.Item(ti).Caption
                         ' Headers containing 番号 or ID turn the IME off; other text items start in
                         ' Hiragana input.
                         If InStr(hStr, "番号", CompareMethod.Text) > 0 Or InStr(hStr, "ID", CompareMethod.Text) > 0 Then
@@ -1104,7 +1106,7 @@ Module modWDBFunc
                             elt.CellEditor = EditC
                         End If
                         Dim hStr As String
-                        hStr = elt.ColumnHeaders.Item(iMem).Caption
+                        hStr = elt.ColumnHeaders.Item(ni).Caption
                         If InStr(hStr, "番号", CompareMethod.Text) > 0 Or InStr(hStr, "ID", CompareMethod.Text) > 0 Then
                             elt.CellImeMode = ImeMode.Off
                         Else
@@ -1610,6 +1612,10 @@ Module modWDBFunc
             ExportSQLtoMDB = False
 
         Finally
+            If MDB.IsCon Then
+                MDB.DBCLOSE()
+            End If
+
             SFD = Nothing
             frmM = Nothing
         End Try
@@ -2634,9 +2640,11 @@ Module modWDBFunc
                 Return False
             End If
 
-            ' The template is opened from the path stored in EX_FileName. The EX_FileData bytes
-            ' stored with the record are not used here.
+            ' The template is opened from the path stored in EX_FileName. A record that carries
+            ' the file in EX_FileData stores only the bare name, so its bytes are written out to
+            ' the temp folder and opened from there.
             sFilePath = dbStr(EX("EX_FileName"))
+            If Not FileExistsE(sFilePath) And IsArray(EX("EX_FileData")) Then sFilePath = OutputExcelDBtoFile(gDB.DB, iExID)
             sExTitle = dbStr(EX("EX_Title"))
 
             If Not FileExistsE(sFilePath) Then
@@ -2754,6 +2762,7 @@ Module modWDBFunc
                     xlA = Nothing
                 Else
                     MsgBox("エクセルの起動に失敗しました。", MsgBoxStyle.Exclamation, "ワイドベース")
+                    Return False
                 End If
                 System.GC.Collect()
             Else
@@ -2794,6 +2803,7 @@ Module modWDBFunc
             ' (title)を出力".
             sMsg = "[" & Trim(iMainID & " " & sMain) & "] (" & sExTitle & ")を出力"
             Call SetOPLog(LOGTYPE.OUTPUT, sMsg, iMainID)
+            OutputExcelReport = True
 
         Catch exc As Exception
             MsgBox("エクセルファイルの出力に失敗しました。" & exc.Message, MsgBoxStyle.Exclamation, "ワイドベース")
