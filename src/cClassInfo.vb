@@ -114,7 +114,6 @@ Public Class cDbDataOne
                     Return False
             End Select
 
-            ResetOrgDat()
             Cmm.CommandText = sSQL
             Ret = Cmm.ExecuteNonQuery()
 
@@ -125,6 +124,7 @@ Public Class cDbDataOne
                 ' Clearing the transaction after Commit keeps Finally from rolling back a
                 ' committed transaction.
                 Cmm.Transaction = Nothing
+                ResetOrgDat()
                 Return True
             Else
                 Return False
@@ -261,11 +261,10 @@ Public Class cDbDataAutoOne
                 RecSet.Close()
             End If
 
-            ResetOrgDat()
-
             If Ret >= 1 Then
                 Cmm.Transaction.Commit()
                 Cmm.Transaction = Nothing
+                ResetOrgDat()
                 Return True
             Else
                 Return False

@@ -203,13 +203,12 @@ Public Class cDbDataCom
                 pErrStr = "主キー項目に値が入力されていません。"
                 Return False
             End If
-            Me.ResetOrgDat()
-
             COM.CommandText = SQL
             UCount = COM.ExecuteNonQuery()
             If UCount >= 1 Then
                 COM.Transaction.Commit()
                 COM.Transaction = Nothing
+                Me.ResetOrgDat()
                 Return True
             Else
                 Return False
@@ -232,7 +231,7 @@ Public Class cDbDataCom
     End Function
 
     Public Function IsPKData(ByVal CN As OleDb.OleDbConnection, ByVal ParamArray PID() As String) As Integer
-        '-1 PKが不正 0 新規 1 修正
+        '-1 PKが不正または照会の失敗 0 新規 1 修正
 
         Dim SQL As String = ""
         Dim i As Integer
@@ -267,7 +266,7 @@ Public Class cDbDataCom
 
         Catch ex As Exception
             pErrStr = ex.Message
-            Return 0
+            Return -1
 
         Finally
             If dr IsNot Nothing Then

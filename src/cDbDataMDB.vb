@@ -72,12 +72,10 @@ Public Class cDbDataMDBInp
             If ANUM Then
                 sql &= vbNewLine & vbNewLine & "SET IDENTITY_INSERT " & ConTable & " OFF"
             End If
-            ' Original values are reset before the insert runs, so this happens even when the
-            ' insert fails.
-            ResetOrgDat()
             cmd.CommandText = sql
             RecCount = cmd.ExecuteNonQuery()
             If RecCount >= 1 Then
+                ResetOrgDat()
                 UpdateDataCmd = True
             Else
                 UpdateDataCmd = False
@@ -150,10 +148,10 @@ Public Class cDbDataMDBExp
                 End If
             Next
             sql &= SqlFld & ")"
-            ResetOrgDat()
             cmd.CommandText = sql
             RecCount = cmd.ExecuteNonQuery()
             If RecCount >= 1 Then
+                ResetOrgDat()
                 UpdateDataCmd = True
             Else
                 UpdateDataCmd = False

@@ -50,7 +50,7 @@ Public Class clsADONETCon
     Public Function GetRecCount(ByVal sSQL As String) As Long
         Dim COLM As OleDbCommand
         Dim Lng As Long = 0
-        Dim reader As OleDbDataReader
+        Dim reader As OleDbDataReader = Nothing
         Try
             COLM = pCN.CreateCommand
             COLM.CommandText = sSQL
@@ -66,6 +66,7 @@ Public Class clsADONETCon
         Catch ex As Exception
             GetRecCount = -1
         Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             reader = Nothing
             COLM = Nothing
         End Try

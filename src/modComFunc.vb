@@ -336,7 +336,7 @@ Module modComFunc
     Public Function GetFileType(ByVal FullName As String) As String
         Try
             GetFileType = ""
-            If Len(FullName) > 2 Then
+            If Len(FullName) > 2 And InStrRev(FullName, ".") > 0 Then
                 GetFileType = Right(FullName, Len(FullName) - InStrRev(FullName, "."))
             End If
         Catch ex As Exception
