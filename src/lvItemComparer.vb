@@ -59,12 +59,14 @@ Public Class lvItemComparer
                         Compare = String.Compare(Sta(1), Sta(0))
                     End If
                 Case ComparerMode.Integer '整数として比較
+                    ' A cell that is empty or no number compares as 0, and one that is no date
+                    ' (below) as the earliest date, so every pair compares the same way each time.
                     If Not pTag Then
-                        Stb(0) = Integer.Parse(lvwX.SubItems(pCol).Text)
-                        Stb(1) = Integer.Parse(lvwY.SubItems(pCol).Text)
+                        Integer.TryParse(lvwX.SubItems(pCol).Text, Stb(0))
+                        Integer.TryParse(lvwY.SubItems(pCol).Text, Stb(1))
                     Else
-                        Stb(0) = Integer.Parse(CStr(lvwX.SubItems(pCol).Tag))
-                        Stb(1) = Integer.Parse(CStr(lvwY.SubItems(pCol).Tag))
+                        Integer.TryParse(CStr(lvwX.SubItems(pCol).Tag), Stb(0))
+                        Integer.TryParse(CStr(lvwY.SubItems(pCol).Tag), Stb(1))
                     End If
 
                     If (pOdr = SortOrder.Ascending) Then
@@ -74,11 +76,11 @@ Public Class lvItemComparer
                     End If
                 Case ComparerMode.DateTime '日付として比較
                     If Not pTag Then
-                        Stc(0) = DateTime.Parse(lvwX.SubItems(pCol).Text)
-                        Stc(1) = DateTime.Parse(lvwY.SubItems(pCol).Text)
+                        DateTime.TryParse(lvwX.SubItems(pCol).Text, Stc(0))
+                        DateTime.TryParse(lvwY.SubItems(pCol).Text, Stc(1))
                     Else
-                        Stc(0) = DateTime.Parse(CStr(lvwX.SubItems(pCol).Tag))
-                        Stc(1) = DateTime.Parse(CStr(lvwY.SubItems(pCol).Tag))
+                        DateTime.TryParse(CStr(lvwX.SubItems(pCol).Tag), Stc(0))
+                        DateTime.TryParse(CStr(lvwY.SubItems(pCol).Tag), Stc(1))
                     End If
                     If (pOdr = SortOrder.Ascending) Then
                         Compare = DateTime.Compare(Stc(0), Stc(1))
