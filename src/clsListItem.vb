@@ -155,8 +155,8 @@ Public Class clsListItem
         End Try
     End Function
     ''' <summary>
-    ''' Removes a named layout that belongs to the current user, together with its display and
-    ''' search rows, in one transaction. An empty name does nothing.
+    ''' Removes a named layout, together with its display and search rows, in one transaction.
+    ''' An empty name does nothing.
     ''' </summary>
     Public Sub DeleteItem(ByVal SaveName As String)
 
@@ -172,7 +172,7 @@ Public Class clsListItem
             Dim SqlStr As String = "SELECT SV_ID FROM SYS_SaveName"
             SqlStr &= " WHERE SV_Kind = " & SetDB(pListType)
             SqlStr &= " AND SV_Name = " & SetDB(SaveName, 0)
-            SqlStr &= " AND U_ID = " & SetDB(pUID)
+            SqlStr &= " AND (U_ID IS NULL OR U_ID = 0)"
             dbCom.CommandText = SqlStr
             dbReader = dbCom.ExecuteReader
             If dbReader.Read Then
@@ -240,8 +240,8 @@ Public Class clsListItem
             Else
                 SqlStr &= " AND SV_Name = " & SetDB(SaveName, 0)
             End If
-            ' The lookup matches only rows without a user ID, but the UPDATE below writes pUID
-            ' into the row.
+            ' Layouts are shared by all users: the lookup matches only rows without a user ID,
+            ' and the UPDATE below writes 0 into the row.
             SqlStr &= " AND (U_ID IS NULL OR U_ID = 0)"
 
             dbCom.CommandText = SqlStr
@@ -283,7 +283,7 @@ Public Class clsListItem
             SqlStr &= ",SV_Name = " & SetDB(SaveName, 0)
             SqlStr &= ",FD_ID = " & SetDB(FDID)
             SqlStr &= ",SV_SView = " & SetDB(SView)
-            SqlStr &= ",U_ID = " & SetDB(pUID)
+            SqlStr &= ",U_ID = 0"
             SqlStr &= " WHERE SV_ID = " & SetDB(SV_ID)
             dbCom.CommandText = SqlStr
             dbCom.ExecuteNonQuery()
@@ -334,7 +334,11 @@ Public Class clsListItem
                 SqlStr &= " SV_Sort = " & SetDB(pSortItem(I).SortKind)
                 SqlStr &= ",SV_SortNum = " & SetDB(I)
                 SqlStr &= " WHERE SV_ID = " & SV_ID
-                SqlStr &= " AND SV_Order = " & SetDB(pSortItem(I).ColNum)
+                If pCallForm = 1 And pListType = 0 Then
+                    SqlStr &= " AND SV_Order = " & SetDB(pSortItem(I).ColNum + 1000)
+                Else
+                    SqlStr &= " AND SV_Order = " & SetDB(pSortItem(I).ColNum)
+                End If
                 dbCom.CommandText = SqlStr
                 dbCom.ExecuteNonQuery()
             Next I
@@ -342,7 +346,7 @@ Public Class clsListItem
             ' and sort order only.
             If SaveName <> "" Then
                 For I = 1 To UBound(pFindItem)
-                    If pListItem(I).ColID <> 0 Then
+                    If pFindItem(I).ColID <> 0 Then
                         SqlStr = "INSERT INTO SYS_SaveSchItem"
                         SqlStr &= "(SV_ID,SV_Order,ITM_ID,SV_Agree,SV_Word)"
                         SqlStr &= " VALUES"
@@ -475,7 +479,8 @@ Public Class clsListItem
                 SqlStr &= " ON SS.SV_ID = SC.SV_ID"
                 SqlStr &= " WHERE SS.SV_Kind = " & SetDB(pListType)
                 If SaveName = "" Then
-                    SqlStr &= " AND SS.SV_ID = " & SetDB(pListType)
+                    SqlStr &= " AND SS.SV_ID = " & SetDB(SV_ID)
+                    SqlStr &= IIf(pCallForm = 1 And pListType = 0, " AND SC.SV_Order >= 1000", " AND SC.SV_Order < 1000")
                 Else
                     SqlStr &= " AND SS.SV_Name = " & SetDB(SaveName, 0)
                 End If
@@ -491,6 +496,8 @@ Public Class clsListItem
                     ICnt2 += 1
                     ReDim Preserve pSortItem(ICnt2)
                     pSortItem(ICnt2).ColNum = dbInt(dbReader("SV_Order"))
+                    ' The 1000 band's orders go back to column numbers, as UpdateItem stored them.
+                    If pCallForm = 1 And pListType = 0 Then pSortItem(ICnt2).ColNum -= 1000
                     pSortItem(ICnt2).SortKind = dbInt(dbReader("SV_Sort"))
                 Loop
                 dbReader.Close()
@@ -500,7 +507,7 @@ Public Class clsListItem
                 SqlStr &= " ON SS.SV_ID = SC.SV_ID"
                 SqlStr &= " WHERE SV_Kind = " & SetDB(pListType)
                 If SaveName = "" Then
-                    SqlStr &= " AND SS.SV_ID = " & SetDB(pListType)
+                    SqlStr &= " AND SS.SV_ID = " & SetDB(SV_ID)
                 Else
                     SqlStr &= " AND SS.SV_Name = " & SetDB(SaveName, 0)
                 End If
@@ -523,6 +530,11 @@ Public Class clsListItem
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
+            If dbReader IsNot Nothing Then
+                If dbReader.IsClosed = False Then
+                    dbReader.Close()
+                End If
+            End If
             dbReader = Nothing
         End Try
     End Sub
@@ -532,10 +544,12 @@ Public Class clsListItem
             Return UBound(pListItem)
         End Get
         Set(ByVal value As Integer)
-            ' Every width, including those kept by Preserve, is reset to DEFWIDTH.
+            ' Entries added by a larger count start at DEFWIDTH; those kept by Preserve keep
+            ' their widths.
+            Dim iOld As Integer = UBound(pListItem)
             ReDim Preserve pListItem(value)
             Dim I As Integer
-            For I = 1 To value
+            For I = iOld + 1 To value
                 pListItem(I).ColWidth = DEFWIDTH
             Next I
         End Set

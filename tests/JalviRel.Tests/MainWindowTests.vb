@@ -195,8 +195,18 @@ Public Class MainWindowTests
             End Function
         Assert.Empty(Answering(Sub() frm.tsItemMain.PerformClick(), choose(Function(fv) fv.lvLeft, Function(fv) fv.btnOut)))
         Assert.Equal(2, frm.tgMain.DispItemCount)
+        ' a descending sort key the layout holds on 名前 stays
+        Run("UPDATE SYS_SaveDispItem SET SV_Sort = 2, SV_SortNum = 1 WHERE ITM_ID = 1")
         Assert.Empty(Answering(Sub() frm.tsItemMain.PerformClick(), choose(Function(fv) fv.lvRight, Function(fv) fv.btnIn)))
         Assert.Equal("M_NAMEKANA", frm.tgMain.DispItemName(3))
+        Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM SYS_SaveDispItem WHERE ITM_ID = 1 AND SV_Sort = 2 AND SV_SortNum = 1"))
+        ' the history window's main list keeps its columns (orders from 1001) and their sort key apart
+        frm.MMRelShow.PerformClick()
+        Assert.Empty(Answering(Sub() Opened(Of frmRelationList)().MMItemMain.PerformClick(), choose(Function(fv) fv.lvRight, Function(fv) fv.btnIn)))
+        Run("UPDATE SYS_SaveDispItem SET SV_Sort = 1, SV_SortNum = 1 WHERE SV_Order = 1001")
+        Assert.Empty(Answering(Sub() Opened(Of frmRelationList)().MMItemMain.PerformClick(), choose(Nothing, Nothing)))
+        Assert.Equal(2L, gDB.GetRecCount("SELECT * FROM SYS_SaveDispItem WHERE SV_SortNum = 1 AND (SV_Order = 1 AND SV_Sort = 2 OR SV_Order = 1001 AND SV_Sort = 1)"))
+        Opened(Of frmRelationList)().Close()
 
         frm.tgRel.elsList.Columns(2).Width = 300
         Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM SYS_SaveDispItem WHERE SV_Width = 30"))

@@ -55,8 +55,14 @@ Public Class MenuTests
     <Fact>
     Public Sub SavedSearch_RestoresItsConditionsAndColumns()
         Dim frm As frmMain = StartWith("山田", "鈴木")
-        frm.tgMain(0) = "M_NAME"
-        frm.tgMain.AgrWord(0) = "山田"
+        ' a user other than the administrator, as frmLoginSQL leaves it
+        Exec("INSERT INTO T_USER (U_ID, U_Name, U_KIND) VALUES (1, '佐藤', 1)")
+        gUID = 1
+        ' three conditions, one more than the list has columns
+        For i As Integer = 0 To 2
+            frm.tgMain(i) = "M_NAME"
+            frm.tgMain.AgrWord(i) = {"山田", "山", "田"}(i)
+        Next
         frm.tsbSExec.PerformClick()
         Assert.Empty(Answering(Sub() frm.MMSave.PerformClick(), Function(f) SaveViewAs(f, "山田さん")))
         ' dropping ふりがな from the list also clears the conditions
@@ -75,7 +81,24 @@ Public Class MenuTests
         Assert.Empty(Answering(Sub() frm.MMRead.PerformClick(), Function(f) SaveViewAs(f, "山田さん")))
         Assert.Equal({"", "名前", "ふりがな"}, Enumerable.Range(1, frm.tgMain.DispItemCount).Select(Function(i) frm.tgMain.DispItemDispName(i)))
         Assert.Equal("山田", frm.tgMain.AgrWord(0))
+        Assert.Equal("田", frm.tgMain.AgrWord(2))
         Assert.Equal(1, frm.tgMain.MaxRow)
+
+        ' Del in the dialog deletes it
+        Assert.Equal("「山田さん」を削除します。よろしいですか？",
+                     Answering(Sub() frm.MMRead.PerformClick(),
+                               Function(f)
+                                   If TypeOf f IsNot frmSaveView Then Return False
+                                   Dim fs As frmSaveView = f
+                                   If f.Tag Is Nothing Then f.Tag = 1 : f.BeginInvoke(New Action(
+                                       Sub()
+                                           fs.lvMain.Items(0).Selected = True
+                                           CallPrivate(fs, "lvMain_KeyDown", fs.lvMain, New KeyEventArgs(Keys.Delete))
+                                           fs.DialogResult = DialogResult.Cancel
+                                       End Sub))
+                                   Return True
+                               End Function).Single())
+        Assert.Equal(0L, gDB.GetRecCount("SELECT * FROM SYS_SaveName WHERE SV_Name = '山田さん'"))
         frm.Close()
     End Sub
 
@@ -106,7 +129,9 @@ Public Class MenuTests
     Public Sub NewItemField_IsOneListColumn_AlsoAfterARestart()
         Dim sPath As String = CopyNew()
         Dim frm As frmMain = StartMain(sPath)
+        frm.tgMain.elsList.Columns(2).Width = 300
         AddField(frm, "住所", 0)
+        Assert.Equal(300, frm.tgMain.DispItemWidth(2))
         For Each bRestart As Boolean In {False, True}
             If bRestart Then frm.Close() : frm = StartMain(sPath)
             Assert.Equal(1, Enumerable.Range(1, frm.tgMain.DispItemCount).Count(Function(i) frm.tgMain.DispItemDispName(i) = "住所"))
