@@ -115,7 +115,8 @@ Public Class clsListItem
                 End If
             Next I
         Catch ex As Exception
-
+            ' The keys stay as they were before the call.
+            pSortItem = WkSortItem
         End Try
     End Sub
     ''' <summary>
@@ -559,7 +560,7 @@ Public Class clsListItem
             Try
                 Return pListItem(IDX).ColID
             Catch ex As Exception
-                Return ""
+                Return 0
             End Try
         End Get
         Set(ByVal value As Integer)
@@ -624,7 +625,7 @@ Public Class clsListItem
             Try
                 Return pFindItem(IDX).ColID
             Catch ex As Exception
-                Return ""
+                Return 0
             End Try
         End Get
         Set(ByVal value As Integer)
@@ -636,7 +637,7 @@ Public Class clsListItem
             Try
                 Return pFindItem(IDX).Agree
             Catch ex As Exception
-                Return ""
+                Return FAGREE.SNon
             End Try
         End Get
         Set(ByVal value As FAGREE)
