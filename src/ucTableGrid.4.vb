@@ -58,7 +58,8 @@ Partial Public Class ucTableGrid
                 End If
             Next
 
-            sOrder = "SELECT TOP " & pMaxRec & " " & sKeyList & " FROM " & TableName
+            ' A maximum of 0 means all rows: no TOP, and the buffer grows as rows are read.
+            sOrder = "SELECT " & IIf(pMaxRec > 0, "TOP " & pMaxRec & " ", "") & sKeyList & " FROM " & TableName
             If pWhereStr <> "" Then
                 sFstr = "(" & pWhereStr & ")"
             End If
@@ -98,6 +99,7 @@ Partial Public Class ucTableGrid
             dR = SQLCom.ExecuteReader()
             j = 0
             Do While dR.Read
+                If j > UBound(pListDat) Then ReDim Preserve pListDat(j * 2)
                 ReDim elsDats(PKItemCount + DispItemCount - 1)
                 dR.GetValues(elsDats)
                 pListDat(j) = elsDats

@@ -153,7 +153,7 @@ Partial Public Class ucTableGrid
 
                 lvkey = elsFind.ActiveCell.Value
 
-                If CDbl(lvkey) >= 0 And CStr(elsFind(1, iRow).Value) <> "" Then
+                If CStr(elsFind(1, iRow).Value) <> "" AndAlso CDbl(lvkey) >= 0 Then
                     elsFind.CellPosition = New Position(iCol, iRow)
                     ValList = CType(elsFind.CellEditor, Editors.SuperiorComboEditor)
                     iOp = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Value

@@ -132,6 +132,7 @@ Partial Public Class ucTableGrid
                 End If
                 If mErr = True Then
                     MsgBox("選択されている範囲へのデータの貼り付けはできません。", MsgBoxStyle.Exclamation, Application.ProductName)
+                    e.Cancel = True
                     Exit Sub
                 End If
 
@@ -212,7 +213,9 @@ Partial Public Class ucTableGrid
                                         MsgBox("データの貼り付けに失敗しました。", MsgBoxStyle.Exclamation, Application.ProductName)
                                         ' On failure, cells already written keep their new values,
                                         ' and no undo entry is recorded because the exit comes
-                                        ' before it. Finally still hides the progress bar.
+                                        ' before it. The sheet's own paste is cancelled as below.
+                                        ' Finally still hides the progress bar.
+                                        e.Cancel = True
                                         Exit Sub
                                     End If
                                 End If
@@ -306,11 +309,11 @@ Partial Public Class ucTableGrid
                             If (mCol >= UBound(pPKItem) Or elsList.Columns(mCol).Width > 0) AndAlso Val(elsList.Columns(mCol).Tag & "") <> 100 Then
                                 mTmp = elsList(mCol, mRow).Text
                                 If Val(elsList.Columns(mCol).Tag & "") = FTYPE.TBit Then
-                                    ' The cell text must convert to Boolean, such as "True",
-                                    ' "False" or a number. Otherwise the cast throws, and the
-                                    ' catch ends the copy without this handler setting the
-                                    ' clipboard.
-                                    mTmp = IIf(mTmp, "1", "0")
+                                    ' A blank cell copies as 0. Other text must convert to
+                                    ' Boolean, such as "True", "False" or a number. Otherwise the
+                                    ' cast throws, and the catch reports it and ends the copy
+                                    ' without this handler setting the clipboard.
+                                    mTmp = IIf(mTmp <> "" AndAlso CBool(mTmp), "1", "0")
                                 End If
                                 mTmp = ConvCsvStr(mTmp)
                                 mWork = mWork & IIf(mWork = "", "", ControlChars.Tab) & mTmp
@@ -338,6 +341,8 @@ Partial Public Class ucTableGrid
             End If
 
         Catch ex As Exception
+            e.Cancel = True
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Application.ProductName)
         Finally
             ProgressBar1.Visible = False
         End Try

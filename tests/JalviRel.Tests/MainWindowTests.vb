@@ -60,6 +60,29 @@ Public Class MainWindowTests
         Assert.True(frm.CMenuMain.Visible And frm.MI_MOPEN.Enabled)
         Assert.False(frm.MI_MDEL.Enabled)
         frm.CMenuMain.Close()
+
+        ' 0 rows at most means all rows
+        frm.tgMain.MaxRec = 0
+        frm.tsbUpdate.PerformClick()
+        Assert.Equal(1, frm.tgMain.MaxRow)
+
+        ' A paste that is refused, or whose cell cannot be saved (ふりがな's column gone from the file
+        ' meanwhile), leaves the sheet's own paste cancelled too.
+        Dim bCancel As Boolean
+        AddHandler frm.tgMain.elsList.ClippingData, Sub(s, a) bCancel = a.Cancel
+        Dim paste = Function(sText As String) As String
+                        Clipboard.SetText(sText)
+                        bCancel = False
+                        Return Answering(Sub() CallPrivate(frm.tgMain.elsList, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))).Single()
+                    End Function
+        CallPrivate(frm.tgMain.elsList, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.A))
+        Assert.Equal("選択されている範囲へのデータの貼り付けはできません。", paste("O'Hara"))
+        Assert.True(bCancel)
+        frm.tgMain.elsList.ClearSelection()
+        Enter(frm.tgMain, 0)
+        Run("ALTER TABLE T_MainInfo RENAME COLUMN M_NAMEKANA TO M_KANA")
+        Assert.Equal("データの貼り付けに失敗しました。", paste("O'Hara" & vbTab & "おはら"))
+        Assert.True(bCancel)
         frm.Close()
     End Sub
 
@@ -95,6 +118,18 @@ Public Class MainWindowTests
             End Sub))
         Assert.Equal("", tg(0))
         Assert.Equal(4, tg.MaxRow)
+
+        ' a field chosen, then the blank item picked in its place, empties the row without a message
+        tg(0) = "M_NAME"
+        Assert.Empty(Answering(
+            Sub()
+                tg.elsFind.ActivePosition = New Position(0, 0)
+                tg.elsFind.EditState = True
+                DirectCast(tg.elsFind.EditingControl, ComboBox).SelectedIndex = 0
+                tg.elsFind.EditState = False
+                Application.DoEvents()
+            End Sub))
+        Assert.Equal("", tg(0))
         frm.Close()
     End Sub
 
