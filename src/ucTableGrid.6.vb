@@ -170,9 +170,10 @@ Partial Public Class ucTableGrid
 
 
         Catch ex As Exception
-
+            ' The caller reports the error; it must not save a half-filled sheet as a success.
+            Throw
         Finally
-            ' Runs even when an error was swallowed above, so the bar never stays visible.
+            ' Runs even when an error is passed on above, so the bar never stays visible.
             ProgressBar1.Visible = False
 
         End Try
@@ -326,7 +327,8 @@ Partial Public Class ucTableGrid
                             End If
 
                         Case FTYPE.TBit
-                            dat2(j, i) = IIf(CBool(w), "1", "")
+                            ' A blank bit stays blank, as in OutputSpr.
+                            dat2(j, i) = IIf((w & "") <> "" AndAlso CBool(w), "1", "")
 
                         Case Else
                             dat2(j, i) = w
@@ -340,7 +342,8 @@ Partial Public Class ucTableGrid
                         c = UBound(Undo_2) + 1
                         ReDim Preserve Undo_2(c)
                         Undo_2(c).Value = CStr(dat2(j, i) & "")
-                        Undo_2(c).R = j + 1
+                        ' Row 1 is the header, so data row j sits on sheet row j + 2.
+                        Undo_2(c).R = j + 2
                         Undo_2(c).C = i + 1
 
                         dat2(j, i) = ""

@@ -326,6 +326,18 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub ExcelList_CtrlEWritesTheList_AndSaysWhenItFails()
+        Dim frm As frmMain = StartWith("山田")
+        Dim export As Action = Sub() CallPrivate(frm.tgMain.elsList, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.E))
+        Dim ws = Books(export).Single().ActiveSheet
+        Assert.Equal({"名前", "山田"}, {ws.Cells(0, 0).Text, ws.Cells(1, 0).Text})
+        ' a column wider than a sheet column can be
+        frm.tgMain.elsList.Columns(2).Width = 2100
+        Assert.StartsWith("エクセルへの出力に失敗しました。", Answering(export).Single())
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub AddressLabels_LayTheSelectedRecordsOutTwoARow()
         Dim frm As frmMain = StartWith("山田", "鈴木", "佐藤")
         Exec("UPDATE T_MainInfo SET M_NAMEKANA = 'すずき' WHERE M_ID = 2")
