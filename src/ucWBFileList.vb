@@ -65,6 +65,11 @@ Public Class ucWBFileList
                     MsgBox(emsg, MsgBoxStyle.Exclamation, "ワイドベース")
                     Exit Sub
                 End If
+            Else
+                emsg = "ファイルの登録に失敗しました。"
+                emsg = emsg & vbCrLf & FileData.ERRSTR
+                MsgBox(emsg, MsgBoxStyle.Exclamation, "ワイドベース")
+                Exit Sub
             End If
 
             'リスト更新
@@ -322,6 +327,7 @@ Public Class ucWBFileList
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
+            If DRead IsNot Nothing AndAlso DRead.IsClosed = False Then DRead.Close()
             DRead = Nothing
         End Try
     End Sub
@@ -551,6 +557,7 @@ Public Class ucWBFileList
                 Clipboard.SetFileDropList(strc)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
         End Try
     End Sub
