@@ -235,14 +235,15 @@ Public Class frmGroupInp
                     If Cell.Text <> "" Then
                         col = Cell.Column
                         row = Cell.Row
-                        ' Sheet coordinates map one to one onto grid coordinates. Cells at column
-                        ' 250 or beyond, or at or past the row limit, are dropped.
-                        If col < 250 And row < mx Then
+                        ' Sheet row 0 holds the captions that the input form writes, so sheet row r
+                        ' goes to grid row r-1. Cells at column 250 or beyond, or past the row limit,
+                        ' are dropped.
+                        If col < 250 And row > 0 And row <= mx Then
                             Dim yob As String
                             yob = Cell.Text
                             ' ==== "\n"記号を"\r\n"に置換 ====
                             yob = Replace(yob, Chr(10), Chr(13) & Chr(10))
-                            eltList(col, row).Text = yob
+                            eltList(col, row - 1).Text = yob
                             ' Scrolls the grid every 30 rows so the loading progress can be seen.
                             ' It is put back to the top after the loop.
                             If col = 0 And row Mod 30 = 0 Then
@@ -256,6 +257,7 @@ Public Class frmGroupInp
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
             If ofrm.Visible = True Then ofrm.Close()
             ofrm = Nothing
@@ -370,8 +372,8 @@ Public Class frmGroupInp
             End If
             'INSERT TABLE
             Dim insOK As String = 0
-            ' Insert failures are collected, and the remaining rows are still inserted. The
-            ' message lists both the successes and the failures.
+            ' Insert failures are collected and get no log entry, and the remaining rows are still
+            ' inserted. The message lists both the successes and the failures.
             For row = 0 To inpCount - 1
                 ofrm.MsgText = "データ取込中（" & Fix(row / inpCount * 100) & " ％)"
                 '関連データのとき
@@ -390,6 +392,7 @@ Public Class frmGroupInp
                         errCount = errCount + 1
                         ReDim Preserve errST(errCount)
                         errST(errCount) = "エラー　" & row + 1 & "行目の更新エラー。" & oData2.ERRSTR
+                        Continue For
                     Else
                         insOK = insOK + 1
                     End If
@@ -413,6 +416,7 @@ Public Class frmGroupInp
                         errCount = errCount + 1
                         ReDim Preserve errST(errCount)
                         errST(errCount) = "エラー　" & row + 1 & "行目の更新エラー。" & oData2.ERRSTR
+                        Continue For
                     Else
                         insOK = insOK + 1
                     End If
@@ -434,9 +438,13 @@ Public Class frmGroupInp
                         errCount = errCount + 1
                         ReDim Preserve errST(errCount)
                         errST(errCount) = "エラー　" & row + 1 & "行目の更新エラー。" & oData2.ERRSTR
+                        Continue For
                     Else
                         insOK = insOK + 1
                     End If
+                    ONum = MainID(row)
+                    OName = GetMNamefromMID(MainID(row)) 'メイン情報のタイトル取得
+                    OPMSG = "[" & Trim(MainID(row) & " " & OName) & "] " & "関連ファイル" & "を新規登録"
                     oData2 = Nothing
                 End If
                 SetOPLog(LOGTYPE.EDIT, OPMSG, ONum, oRelNum) '新規作成
@@ -456,6 +464,7 @@ Public Class frmGroupInp
                 ofrmE.ShowMsg()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
             If ofrm.Visible = True Then ofrm.Close()
             ofrm = Nothing
@@ -498,10 +507,10 @@ Public Class frmGroupInp
 
     Private Sub eltList_KeyDown(sender As Object, e As KeyEventArgs) Handles eltList.KeyDown
         Try
-            Dim actRow As Integer = eltList.ActivePosition.Row
-            ' The field type is read from the active row's Tag. Only date and time rows react to
-            ' F3.
-            Dim ftp As FTYPE = eltList.Rows(actRow).Tag
+            Dim actCol As Integer = eltList.ActivePosition.Column
+            ' A row is a record, so the field type is read from the active column's Tag. Only date
+            ' and time columns react to F3.
+            Dim ftp As FTYPE = eltList.Columns(actCol).Tag
             If e.KeyCode = Keys.F3 Then
                 If ftp = FTYPE.TDate Then
                     eltList.ActiveCell.Text = Format(Now, "yyyy/MM/dd")
@@ -515,8 +524,8 @@ Public Class frmGroupInp
 
     Private Sub eltList_ShortCutNotifyEnter(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ShortCutNotifyEventArgs)
         Try
-            Dim actRow As Integer = eltList.ActivePosition.Row
-            Dim ftp As FTYPE = eltList.Rows(actRow).Tag
+            Dim actCol As Integer = eltList.ActivePosition.Column
+            Dim ftp As FTYPE = eltList.Columns(actCol).Tag
             If ftp = FTYPE.TMemo And eltList.EditState = True Then
                 My.Computer.Keyboard.SendKeys("^{ENTER}")
             Else

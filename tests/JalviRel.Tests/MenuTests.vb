@@ -154,11 +154,12 @@ Public Class MenuTests
     End Sub
 
     ' Runs the bulk input mi on the file sPath (file type iFilter), or on sPaste pasted into its grid
-    ' after beforePaste, as a user does, and returns what the screen reports at the end.
+    ' after beforePaste, as a user does, and returns what the screen reports at the end, or else the
+    ' texts of its message boxes.
     Private Function BulkInput(ByVal mi As ToolStripMenuItem, ByVal iFilter As Integer, ByVal sPath As String, Optional ByVal sPaste As String = Nothing, Optional ByVal beforePaste As Action(Of frmGroupInp) = Nothing) As String
         Dim fg As frmGroupInp = Nothing
         Dim sRes As String = Nothing
-        Answering(Sub() mi.PerformClick(),
+        Dim msgs As List(Of String) = Answering(Sub() mi.PerformClick(),
                   Function(f)
                       If TypeOf f Is frmMainKeySelect Then
                           DirectCast(f, frmMainKeySelect).lvMain.Items(0).Checked = True
@@ -188,7 +189,7 @@ Public Class MenuTests
                       End If
                       Return True
                   End Function)
-        Return sRes
+        Return If(sRes, String.Join(vbLf, msgs))
     End Function
 
     <Fact>
@@ -199,7 +200,8 @@ Public Class MenuTests
         File.WriteAllText(sCsv, "鈴木,すずき,1" & vbCrLf & "佐藤,さとう,0" & vbCrLf, Text.Encoding.GetEncoding("Shift_JIS"))
         Dim sXls As String = Path.ChangeExtension(sCsv, "xls")
         Dim bk As SpreadsheetGear.IWorkbook = SpreadsheetGear.Factory.GetWorkbook()
-        bk.ActiveSheet.Cells(0, 0).Value = "田中"
+        bk.ActiveSheet.Cells(0, 0).Value = "名前"   ' the captions row of the input form
+        bk.ActiveSheet.Cells(1, 0).Value = "田中"
         bk.SaveAs(sXls, SpreadsheetGear.FileFormat.Excel8)
 
         Assert.Equal("2件のﾃﾞｰﾀが正常に登録されました。", BulkInput(frm.MMInp_M, 2, sCsv))
@@ -239,6 +241,25 @@ Public Class MenuTests
             End Sub))
         Assert.True(bFocused)
         Assert.False(bEditing)
+        frm.Close()
+    End Sub
+
+    ' Another program holds the data file locked for 35 s while the rows are checked: the import
+    ' says that it failed.
+    <Fact>
+    Public Sub BulkInput_TellsOfADatabaseError()
+        Dim frm As frmMain = StartWith("山田")
+        Dim sRes As String = BulkInput(frm.MMInp_R, 0, "", "山田" & vbTab & "2024/05/10" & vbCrLf,
+            Sub(fg)
+                Dim lk As New clsAccessCon
+                lk.DBCONN(gDBName, "")
+                Dim cmd = lk.DB.CreateCommand()
+                cmd.CommandText = "BEGIN EXCLUSIVE"
+                cmd.ExecuteNonQuery()
+                Threading.Tasks.Task.Delay(35000).ContinueWith(Sub(t) lk.DBCLOSE())
+            End Sub)
+        Assert.StartsWith("シートの内容をデータベースに書き込みます。" & vbLf & "SQLite error", sRes)
+        Assert.Equal(0L, gDB.GetRecCount("SELECT * FROM T_MainRelationInfo"))
         frm.Close()
     End Sub
 
