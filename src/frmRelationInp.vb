@@ -218,9 +218,9 @@ Public Class frmRelationInp
             vLogOP = "[" & Trim(vMID & " " & vMName) & "] 対応履歴情報を" & vItole & " (対応履歴 " & pRelID & ")"
             SetOPLog(LOGTYPE.EDIT, vLogOP, vMID, pRelID)
 
-            ' This stores a new lock ID in pHID after every save. For a new record it is the first
-            ' lock, and FormClosing releases it.
-            If pUK <= 1 Then
+            ' A new record gets its first lock after its first save; a record that already holds
+            ' one keeps it. FormClosing releases it.
+            If pUK <= 1 AndAlso pHID <= 0 Then
                 pHID = SetEditInfo(-1, pRelID)
             End If
 
