@@ -137,7 +137,7 @@ Public Class frmSqlMdb
                 End If
 
                 '' ユーザー作成
-                pSQLDB.ChangeDatabase("[" & sNewDB & "]")
+                pSQLDB.ChangeDatabase(sNewDB)
                 sSQL = "CREATE USER WDBUSER FOR LOGIN WDBUSER"
                 cmdTMP.CommandText = sSQL
                 cmdTMP.ExecuteNonQuery()
@@ -296,6 +296,7 @@ Public Class frmSqlMdb
 
             '' トランザクション処理
             If cmdTMP IsNot Nothing AndAlso cmdTMP.Transaction IsNot Nothing Then cmdTMP.Transaction.Rollback()
+            If rsDAT IsNot Nothing AndAlso Not rsDAT.IsClosed Then rsDAT.Close()
             rsDAT = Nothing
             cmdTMP = Nothing
             cmdDAT = Nothing
@@ -506,6 +507,7 @@ ExpData:
 
             '' トランザクション処理
             If cmdTMP IsNot Nothing AndAlso cmdTMP.Transaction IsNot Nothing Then cmdTMP.Transaction.Rollback()
+            If rsDAT IsNot Nothing AndAlso Not rsDAT.IsClosed Then rsDAT.Close()
             rsDAT = Nothing
             cmdTMP = Nothing
             cmdDAT = Nothing
