@@ -51,6 +51,7 @@ Partial Public Class frmMain
             End Try
 
             If UpdateDB(gDB.DB) = False Then
+                CloseJalviRel(True)
                 mstr = "ワイドベースファイルが開けませんでした。正しいワイドベースファイルであるか確認してください。"
                 MsgBox(mstr, MsgBoxStyle.Critical, "ワイドベース")
                 Exit Sub
@@ -69,6 +70,7 @@ Partial Public Class frmMain
             'ログインユーザー取得
             gUID = 0
             If gUser.ReadData(gDB.DB, 0) = False Then
+                CloseJalviRel(True)
                 mstr = "ワイドベースファイルが開けませんでした。ユーザー情報が確認できませんでした。"
                 MsgBox(mstr, MsgBoxStyle.Critical, "ワイドベース")
                 Exit Sub
@@ -326,6 +328,7 @@ Partial Public Class frmMain
                     SetRelationData(-1)
                 End If
             End If
+            frmI.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally

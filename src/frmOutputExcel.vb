@@ -328,6 +328,7 @@ Public Class frmOutputExcel
                 stm = "テンプレートファイルの取得に失敗しました。"
                 stm += vbCrLf & db.ERRSTR
                 MsgBox(stm, MsgBoxStyle.Exclamation, "ワイドベース")
+                Exit Sub
             Else
                 sFName = cDBstr.dbStr(db("EX_FileName"))
             End If
@@ -336,6 +337,7 @@ Public Class frmOutputExcel
                 stm = "テンプレートファイルが存在しません。"
                 stm += vbCrLf & vbCrLf & sFName
                 MsgBox(stm, MsgBoxStyle.Exclamation, "ワイドベース")
+                Exit Sub
             End If
 
             If OpenFile(sFName, "") = False Then
@@ -604,6 +606,8 @@ Public Class frmOutputExcel
             adp.ExecuteNonQuery()
 
         Catch ex As Exception
+            e.CancelEdit = True
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
             adp = Nothing
         End Try

@@ -201,6 +201,7 @@ Public Class frmRelationList
                 IniRelationData()
                 SetRelationData()
             End If
+            LForm.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         End Try

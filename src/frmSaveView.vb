@@ -87,9 +87,9 @@ Public Class frmSaveView
                 If Trim(txtSName.Text) = "" Then Exit Sub
 
                 For Each myLVitem In lvMain.Items()
-                    ' The comparison is case-sensitive and uses the untrimmed text, while SaveName
-                    ' trims it.
-                    If myLVitem.Text = txtSName.Text Then
+                    ' The comparison is case-sensitive and uses the trimmed text, the name that
+                    ' SaveName gives.
+                    If myLVitem.Text = Trim(txtSName.Text) Then
                         msg = "既に「" & myLVitem.Text & "」は存在します。上書きしますか？"
                         If MsgBox(msg, MsgBoxStyle.OkCancel, "ワイドベース") = MsgBoxResult.Cancel Then
                             Exit Sub
