@@ -236,6 +236,11 @@ Public Class MenuTests
 
         File.WriteAllText(sCsv, "山田,2024/05/10" & vbCrLf & "木村,2024/05/11" & vbCrLf, Text.Encoding.GetEncoding("Shift_JIS"))
         Assert.Contains("2行目のメイン項目が見つかりません。", BulkInput(frm.MMInp_R, 2, sCsv))
+        ' a field removed meanwhile by another user: the import says that it failed, then the list read again
+        Dim sErr As String = "SQLite error" & vbCrLf & "no such column: M_NAME"
+        Assert.Equal(String.Join(vbLf, "シートの内容をデータベースに書き込みます。", sErr, sErr),
+                     BulkInput(frm.MMInp_R, 0, "", "山田" & vbTab & "2024/05/10" & vbCrLf, Sub(fg) Exec("ALTER TABLE T_MainInfo RENAME COLUMN M_NAME TO M_NAME2")))
+        Exec("ALTER TABLE T_MainInfo RENAME COLUMN M_NAME2 TO M_NAME")
         Assert.Equal(0L, gDB.GetRecCount("SELECT * FROM T_MainRelationInfo"))
         frm.Close()
     End Sub
@@ -266,25 +271,6 @@ Public Class MenuTests
             End Sub))
         Assert.True(bFocused)
         Assert.False(bEditing)
-        frm.Close()
-    End Sub
-
-    ' Another program holds the data file locked for 35 s while the rows are checked: the import
-    ' says that it failed.
-    <Fact>
-    Public Sub BulkInput_TellsOfADatabaseError()
-        Dim frm As frmMain = StartWith("山田")
-        Dim sRes As String = BulkInput(frm.MMInp_R, 0, "", "山田" & vbTab & "2024/05/10" & vbCrLf,
-            Sub(fg)
-                Dim lk As New clsAccessCon
-                lk.DBCONN(gDBName, "")
-                Dim cmd = lk.DB.CreateCommand()
-                cmd.CommandText = "BEGIN EXCLUSIVE"
-                cmd.ExecuteNonQuery()
-                Threading.Tasks.Task.Delay(35000).ContinueWith(Sub(t) lk.DBCLOSE())
-            End Sub)
-        Assert.StartsWith("シートの内容をデータベースに書き込みます。" & vbLf & "SQLite error", sRes)
-        Assert.Equal(0L, gDB.GetRecCount("SELECT * FROM T_MainRelationInfo"))
         frm.Close()
     End Sub
 
