@@ -61,7 +61,7 @@ Public Class frmFileList
             tgFile.UpdateList()
             tgFile.elsList.FreezeColumns = 3
 
-            If tgFile.MaxRow = tgFile.MaxRec Then
+            If tgFile.MaxRec > 0 And tgFile.MaxRow = tgFile.MaxRec Then
                 tlMsg.Text = "注意：検索結果が" & tgFile.MaxRec & "件を超えています。最新の" & tgFile.MaxRec & "件を表示しています。"
             Else
                 tlMsg.Text = tgFile.MaxRow & "件"

@@ -450,7 +450,7 @@ Partial Public Class frmMain
 
             tgMain.elsList.FreezeColumns = IIf(tgMain.elsList.Columns.Count > 3, 3, 0)
 
-            If tgMain.MaxRow = tgMain.MaxRec Then
+            If tgMain.MaxRec > 0 And tgMain.MaxRow = tgMain.MaxRec Then
                 tlMsg.Text = "注意：検索結果が" & tgMain.MaxRec & "件を超えています。最新の" & tgMain.MaxRec & "件を表示しています。"
             Else
                 tlMsg.Text = tgMain.MaxRow & "件"

@@ -147,7 +147,7 @@ Public Class frmRelationList
             tgRel.UpdateList()
             tgRel.elsList.FreezeColumns = 3
 
-            If tgRel.MaxRow = tgRel.MaxRec Then
+            If tgRel.MaxRec > 0 And tgRel.MaxRow = tgRel.MaxRec Then
                 tlMsg.Text = "注意：検索結果が" & tgRel.MaxRec & "件を超えています。最新の" & tgRel.MaxRec & "件を表示しています。"
             Else
                 tlMsg.Text = tgRel.MaxRow & "件"
