@@ -237,16 +237,16 @@ Module modWDBFunc
             Dim i As Integer
 
             Dim sMsg As String
-            Dim iName As String
+            Dim sItemName As String
 
             Dim p As Integer = -1
 
             For i = 1 To LI.ItemCount
                 ' The check stops at the first duplicate, after telling the user about it.
-                iName = GetItemName(LI.ItemID(i))
+                sItemName = GetItemName(LI.ItemID(i))
 
                 '同じ項目名が存在するかチェック
-                If IsItemName(iName, LI.ItemID(i), IKind) Then
+                If IsItemName(sItemName, LI.ItemID(i), IKind) Then
                     If IKind = 0 Then
                         sMsg = "メイン情報の項目名に"
                     Else
@@ -407,8 +407,8 @@ Module modWDBFunc
                 ' empty result leaves this loop with nothing to do.
                 For i = 1 To UBound(SID)
                     sSQL = ""
-                    Dim rStr As Integer
-                    Dim rNum As Integer
+                    Dim iNumAgree As Integer
+                    Dim iFlgAgree As Integer
                     ' Old match codes are remapped by item type. String types (0, 4) change 3 to
                     ' 6. Number, date and time types (1, 2, 3) shift 1-5 up by one, so 2 becomes 3
                     ' and 5 becomes 6. The flag type (5) moves 1-2 to 7-8. All other codes keep
@@ -420,13 +420,13 @@ Module modWDBFunc
                             End If
                         Case 1, 2, 3
                             If SAG(i) >= 1 And SAG(i) <= 5 Then  '数値・日付
-                                rStr = SAG(i) + 1
-                                sSQL = "UPDATE SYS_SaveSchItem SET SV_Agree = " & rStr & " WHERE SV_ID = " & SID(i) & " AND SV_Order = " & SOD(i)
+                                iNumAgree = SAG(i) + 1
+                                sSQL = "UPDATE SYS_SaveSchItem SET SV_Agree = " & iNumAgree & " WHERE SV_ID = " & SID(i) & " AND SV_Order = " & SOD(i)
                             End If
                         Case 5
                             If SAG(i) >= 1 And SAG(i) <= 2 Then   'フラグ
-                                rNum = SAG(i) + 6
-                                sSQL = "UPDATE SYS_SaveSchItem SET SV_Agree = " & rNum & " WHERE SV_ID = " & SID(i) & " AND SV_Order = " & SOD(i)
+                                iFlgAgree = SAG(i) + 6
+                                sSQL = "UPDATE SYS_SaveSchItem SET SV_Agree = " & iFlgAgree & " WHERE SV_ID = " & SID(i) & " AND SV_Order = " & SOD(i)
                             End If
                     End Select
                     If sSQL <> "" Then
@@ -2460,11 +2460,11 @@ Module modWDBFunc
 
             oReg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(sPath)
 
-            Dim strDate2 As Integer = CInt(oReg.GetValue(sKey, DefH))
+            Dim iHeight As Integer = CInt(oReg.GetValue(sKey, DefH))
 
             oReg.Close()
 
-            Return strDate2
+            Return iHeight
         Catch ex As Exception
             Return 30
         End Try
