@@ -414,16 +414,16 @@ Module modWDBFunc
                     ' and 5 becomes 6. The flag type (5) moves 1-2 to 7-8. All other codes keep
                     ' their value.
                     Select Case IT(i)
-                        Case 0, 4
+                        Case cDBstr.FTYPE.TStr, cDBstr.FTYPE.TMemo
                             If SAG(i) = 3 Then   '文字列
                                 sSQL = "UPDATE SYS_SaveSchItem SET SV_Agree = 6 WHERE SV_ID = " & SID(i) & " AND SV_Order = " & SOD(i)
                             End If
-                        Case 1, 2, 3
+                        Case cDBstr.FTYPE.TNun, cDBstr.FTYPE.TDate, cDBstr.FTYPE.TTime
                             If SAG(i) >= 1 And SAG(i) <= 5 Then  '数値・日付
                                 iNumAgree = SAG(i) + 1
                                 sSQL = "UPDATE SYS_SaveSchItem SET SV_Agree = " & iNumAgree & " WHERE SV_ID = " & SID(i) & " AND SV_Order = " & SOD(i)
                             End If
-                        Case 5
+                        Case cDBstr.FTYPE.TBit
                             If SAG(i) >= 1 And SAG(i) <= 2 Then   'フラグ
                                 iFlgAgree = SAG(i) + 6
                                 sSQL = "UPDATE SYS_SaveSchItem SET SV_Agree = " & iFlgAgree & " WHERE SV_ID = " & SID(i) & " AND SV_Order = " & SOD(i)
@@ -1084,7 +1084,7 @@ Module modWDBFunc
                 elt.Columns.Item(ni).DataField = dbStr(ItemDT(ti)("ITM_FIELD"))
 
                 Select Case dbInt(ItemDT(ti)("ITM_TYPE"))
-                    Case 0
+                    Case cDBstr.FTYPE.TStr
                         Dim cEditor As GrapeCity.Win.ElTabelle.Editors.TextEditor = New GrapeCity.Win.ElTabelle.Editors.TextEditor
                         cEditor.MultiLine = False
                         cEditor.WordWrap = True
@@ -1112,7 +1112,7 @@ Module modWDBFunc
                         Else
                             elt.CellImeMode = ImeMode.Hiragana
                         End If
-                    Case 1
+                    Case cDBstr.FTYPE.TNun
                         elt.CellImeMode = ImeMode.Off
 
                         Dim cEditor As GrapeCity.Win.ElTabelle.Editors.NumberEditor = New GrapeCity.Win.ElTabelle.Editors.NumberEditor
@@ -1146,7 +1146,7 @@ Module modWDBFunc
                             .CellAlignVertical = GrapeCity.Win.ElTabelle.AlignVertical.Center
                         End With
 
-                    Case 2
+                    Case cDBstr.FTYPE.TDate
                         elt.CellImeMode = ImeMode.Off
                         Dim cEditor As GrapeCity.Win.ElTabelle.Editors.DateEditor = New GrapeCity.Win.ElTabelle.Editors.DateEditor
                         cEditor.MinDate = CDate("1900/1/1")
@@ -1167,7 +1167,7 @@ Module modWDBFunc
                             .CellAlignVertical = GrapeCity.Win.ElTabelle.AlignVertical.Center
                         End With
 
-                    Case 3
+                    Case cDBstr.FTYPE.TTime
                         elt.CellImeMode = ImeMode.Off
                         Dim cEditor As GrapeCity.Win.ElTabelle.Editors.DateEditor = New GrapeCity.Win.ElTabelle.Editors.DateEditor
                         cEditor.MinDate = CDate("1900/1/1")
@@ -1182,7 +1182,7 @@ Module modWDBFunc
                             .CellAlignVertical = GrapeCity.Win.ElTabelle.AlignVertical.Center
                         End With
 
-                    Case 4
+                    Case cDBstr.FTYPE.TMemo
                         Dim cEditor As GrapeCity.Win.ElTabelle.Editors.TextEditor = New GrapeCity.Win.ElTabelle.Editors.TextEditor
                         cEditor.MultiLine = True
                         cEditor.WordWrap = True
@@ -1198,7 +1198,7 @@ Module modWDBFunc
                             .CellAlignVertical = GrapeCity.Win.ElTabelle.AlignVertical.Center
                         End With
 
-                    Case 5
+                    Case cDBstr.FTYPE.TBit
                         Dim cEditor As GrapeCity.Win.ElTabelle.Editors.CheckBoxEditor = New GrapeCity.Win.ElTabelle.Editors.CheckBoxEditor
                         elt.CellEditor = cEditor
 
