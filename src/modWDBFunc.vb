@@ -2889,7 +2889,7 @@ Module modWDBFunc
                 RD.Close()
             Next
 
-            Return CBool(Pi > 0)
+            Return Pi > 0
 
         Catch ex As Exception
             Return False
