@@ -1349,9 +1349,7 @@ Module modWDBFunc
     Public Function GetRowMainID(ByVal tg As ucTableGrid, Optional ByVal row As Integer = -1) As Integer
         Try
             Dim RID As Integer = GetRowID(tg, row)
-            Dim MID As Integer = GetMIDfromRID(RID)
-
-            Return MID
+            Return GetMIDfromRID(RID)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
             Return -1
@@ -1646,8 +1644,6 @@ Module modWDBFunc
 
     Public Function UpDateFile(ByVal cmd As OleDbCommand, ByVal MainID As Integer, ByVal sFilePath As String,
                                Optional ByVal CheckOnly As Boolean = False) As String
-        Dim MSG As String = ""
-
         Try
             If Not FileExistsE(sFilePath) Then
                 Return "ファイルが見つかりません。" & vbCrLf & sFilePath
@@ -1667,9 +1663,7 @@ Module modWDBFunc
                 Return ""
             End If
 
-            MSG = UpDateRefFile(cmd, MainID, sFilePath)
-
-            Return MSG
+            Return UpDateRefFile(cmd, MainID, sFilePath)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
             ' After an exception the message is shown and "" is returned, which callers read the
