@@ -210,13 +210,13 @@ Public Class ucWBFileList
         Dim DRead As System.Data.OleDb.OleDbDataReader = Nothing
 
         Dim I As Integer
-        Dim CDate2, FDate As Date
+        Dim RegDate, FDate As Date
         Dim FSize As Integer
         Dim T_Img As System.Drawing.Image
         Dim FI As System.Windows.Forms.ListViewItem
         Dim sDate As String = ""
-        Dim FPath, StrSQL, Fsize_S, EXT, Edate As String
-        Dim [cDate] As String = ""
+        Dim FPath, StrSQL, Fsize_S, sFName, EXT As String
+        Dim sRegDate As String = ""
 
         Try
             ' The connection and IDs are stored before the visibility check. Later actions reuse
@@ -280,9 +280,9 @@ Public Class ucWBFileList
             DRead = DCmd.ExecuteReader()
             While DRead.Read
                 FPath = cDBstr.dbStr(DRead.Item("F_FileName"))
-                ' EXT holds the file name without its folder and becomes the item text. Edate
+                ' sFName holds the file name without its folder and becomes the item text. EXT
                 ' holds the extension used for the icon.
-                EXT = Path.GetFileName(FPath)
+                sFName = Path.GetFileName(FPath)
 
                 If FileExistsE(FPath) Then
                     '存在する時
@@ -300,15 +300,15 @@ Public Class ucWBFileList
                 If FDate <> #1/1/1900# Then
                     sDate = Format(FDate, "yyyy/MM/dd HH:mm")
                 End If
-                If CDate2 <> #1/1/1900# Then
-                    [cDate] = Format(CDate2, "yyyy/MM/dd HH:mm")
+                If RegDate <> #1/1/1900# Then
+                    sRegDate = Format(RegDate, "yyyy/MM/dd HH:mm")
                 End If
                 '表示リストへ追加
-                FI = Me.lstFile.Items.Add(EXT)
+                FI = Me.lstFile.Items.Add(sFName)
                 FI.Tag = cDBstr.dbInt(DRead.Item("F_ID"))
-                Edate = Path.GetExtension(FPath)
+                EXT = Path.GetExtension(FPath)
                 '拡張子に関連付けされている関連付けアイコンを取得する
-                T_Img = GetAppIcon(Edate)
+                T_Img = GetAppIcon(EXT)
                 'アイコン画像をImageListに追加する
                 ilstFile.Images.Add(T_Img)
                 ilstFileS.Images.Add(T_Img)
