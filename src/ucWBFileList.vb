@@ -292,15 +292,15 @@ Public Class ucWBFileList
                     '存在しない時
                     FSize = -1
                     sDate = ""
-                    ' 1900-01-01 is used as the "no date" value, and the date is only formatted
-                    ' when it differs.
-                    FDate = #1/1/1900#
+                    ' cDBstr.dtNull (1900-01-01) is used as the "no date" value, and the date is
+                    ' only formatted when it differs.
+                    FDate = cDBstr.dtNull
                 End If
                 Fsize_S = FSizeStr(FSize)
-                If FDate <> #1/1/1900# Then
+                If FDate <> cDBstr.dtNull Then
                     sDate = Format(FDate, "yyyy/MM/dd HH:mm")
                 End If
-                If RegDate <> #1/1/1900# Then
+                If RegDate <> cDBstr.dtNull Then
                     sRegDate = Format(RegDate, "yyyy/MM/dd HH:mm")
                 End If
                 '表示リストへ追加
