@@ -55,7 +55,7 @@ Public Class ucWBFileList
             If FileData.NewData(pDB) Then
                 ' When MID is zero or less, M_ID is left unset, so the row belongs to no record.
                 If MID > 0 Then
-                    FileData("M_ID") = CInt(MID)
+                    FileData("M_ID") = MID
                 End If
                 FileData("F_FileName") = sFName
                 '更新
@@ -358,7 +358,6 @@ Public Class ucWBFileList
     Public Function UpDateFile(ByVal sFilePath As String) As String
         Dim DCmd As System.Data.OleDb.OleDbCommand = Nothing
 
-        Dim sRes As String
         Dim emsg, fName As String
         Dim MyWaitForm As frmWait = New frmWait()
         Try
@@ -386,9 +385,7 @@ Public Class ucWBFileList
             'Waitフォーム表示
             MyWaitForm.ShowMsg(False)
             DCmd = pDB.CreateCommand()
-            sRes = UpDateRefFile(DCmd, pMainID, sFilePath)
-
-            Return sRes
+            Return UpDateRefFile(DCmd, pMainID, sFilePath)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
             Return ""
