@@ -8,7 +8,7 @@ Public Class cDbDataMDBInp
     Public Function NewDataCmd(ByVal cmd As OleDbCommand) As Boolean
         Dim dr As OleDbDataReader = Nothing
         Dim FldIdx As Integer
-        Dim FieldCount As Integer
+        Dim LastFldIdx As Integer
         Try
             Dim Sql As String = "SELECT * FROM " & ConTable
             ' The filter on the first key being NULL is there to read the column layout without
@@ -17,10 +17,10 @@ Public Class cDbDataMDBInp
             Sql &= " WHERE " & Wh
             cmd.CommandText = Sql
             dr = cmd.ExecuteReader
-            FieldCount = dr.FieldCount - 1
+            LastFldIdx = dr.FieldCount - 1
 
-            ReDim pRecData(FieldCount)
-            For FldIdx = 0 To FieldCount
+            ReDim pRecData(LastFldIdx)
+            For FldIdx = 0 To LastFldIdx
                 pRecData(FldIdx).FieldName = dr.GetName(FldIdx)
                 pRecData(FldIdx).FieldType = dr.GetFieldType(FldIdx).Name
                 Dim FldSize As Integer = dr.GetSchemaTable.Rows(FldIdx)("ColumnSize")
@@ -102,7 +102,7 @@ Public Class cDbDataMDBExp
         Dim sql As String = ""
         Dim SqlFld As String = ""
         Dim MID, ITM_ID As Integer
-        Dim NewMID, ITM2_ID As Integer
+        Dim NewMID, NewITM_ID As Integer
         Try
             sql = "INSERT INTO " & ConTable & "("
             For FldIdx = 0 To FCount - 1
@@ -137,8 +137,8 @@ Public Class cDbDataMDBExp
                         ' As for M_ID, an ITM_ID above the upper bound of aITMID is written as
                         ' NULL.
                         If ITM_ID <= UBound(aITMID) Then
-                            ITM2_ID = aITMID(dbInt(Item(FldIdx)))
-                            SqlFld &= SetDB(ITM2_ID)
+                            NewITM_ID = aITMID(dbInt(Item(FldIdx)))
+                            SqlFld &= SetDB(NewITM_ID)
                         Else
                             SqlFld &= "NULL"
                         End If
