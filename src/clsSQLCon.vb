@@ -15,23 +15,23 @@ Public Class clsSQLCon
     ''   機能      : DB接続
     ''-----------------------------------------
     Public Function DBCONN(ByVal Sever As String, ByVal DBName As String, ByVal User As String, ByVal Pass As String, ByRef sERR As String) As Boolean
-        Dim strCon As New System.Data.Common.DbConnectionStringBuilder
+        Dim conBuilder As New System.Data.Common.DbConnectionStringBuilder
         Try
             ' The builder quotes values holding ; ' " or =, so such a password is passed whole.
-            strCon("Provider") = "SQLOLEDB"
-            strCon("Data Source") = Sever
+            conBuilder("Provider") = "SQLOLEDB"
+            conBuilder("Data Source") = Sever
             ' With an empty name, the server opens the login's default database.
             If DBName <> "" Then
-                strCon("Initial Catalog") = DBName
+                conBuilder("Initial Catalog") = DBName
             End If
-            strCon("User ID") = User
-            strCon("Password") = Pass
+            conBuilder("User ID") = User
+            conBuilder("Password") = Pass
 
             ' With 0 or less, no timeout is set and the provider default applies.
             If ConTimeOut > 0 Then
-                strCon("Connect Timeout") = CStr(ConTimeOut)
+                conBuilder("Connect Timeout") = CStr(ConTimeOut)
             End If
-            pCN.ConnectionString = strCon.ConnectionString
+            pCN.ConnectionString = conBuilder.ConnectionString
             pCN.Open()
             DBCONN = True
         Catch ex As Exception
