@@ -303,13 +303,13 @@ Public Class frmGroupInp
                 Next
                 '1行分の内容すべてが""なら対象外にする
                 If stTmp <> "" Then
-                    Dim addOK As Boolean = False
+                    Dim hasErr As Boolean = False
                     'メイン項目が未入力になっていないかチェック
                     If (pMode = INPMODE.MODE_REL Or pMode = INPMODE.MODE_FILE) Then
                         For col = 0 To pMainMaxCol
                             'メイン項目が未入力になっていないかチェック
                             If inpST(inpCount, col) = "" Then
-                                addOK = True
+                                hasErr = True
                                 errCount = errCount + 1
                                 ReDim Preserve errST(errCount)
                                 errST(errCount) = "エラー　" & row + 1 & "行目のメイン項目が未入力です。"
@@ -318,7 +318,7 @@ Public Class frmGroupInp
                         Next
 
                         Dim matchCnt As Integer = -1
-                        If addOK = False Then
+                        If hasErr = False Then
                             matchCnt = 0
                             Dim sqlstr As String = "SELECT M_ID FROM T_MainInfo WHERE"
                             For col = 0 To pMainMaxCol
@@ -340,7 +340,7 @@ Public Class frmGroupInp
                         ' matchCnt stays -1 when a key item was blank. That row was already
                         ' reported, so it is not reported a second time as not found.
                         If matchCnt = 0 Or matchCnt > 1 Then
-                            addOK = True
+                            hasErr = True
                             errCount = errCount + 1
                             ReDim Preserve errST(errCount)
                             If matchCnt = 0 Then
@@ -350,7 +350,7 @@ Public Class frmGroupInp
                             End If
                         End If
                     End If
-                    If addOK = False Then
+                    If hasErr = False Then
                         inpCount = inpCount + 1
                     End If
                 End If

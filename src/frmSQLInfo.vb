@@ -10,7 +10,7 @@ Public Class frmSQLInfo
     '初期化処理
     Public Function ShowForm() As Boolean
         Try
-            Dim Cancel As Boolean = False
+            Dim bOK As Boolean = False
             txtSQLS.Text = SqlSName
             txtSQLD.Text = SqlDName
             txtSQLU.Text = SqlUName
@@ -27,9 +27,8 @@ Public Class frmSQLInfo
             ' Only btnOK sets DialogResult to OK; Cancel or the close box leave every field
             ' unchanged.
             If Me.DialogResult = Windows.Forms.DialogResult.OK Then
-                ' Despite its name, Cancel is True only when OK was pressed, so True means the
-                ' settings were saved.
-                Cancel = True
+                ' bOK is True only when OK was pressed, so True means the settings were saved.
+                bOK = True
                 SqlSName = txtSQLS.Text
                 SqlDName = txtSQLD.Text
                 SqlUName = txtSQLU.Text
@@ -37,7 +36,7 @@ Public Class frmSQLInfo
                 SqlSecType = CByte(IIf(radSec0.Checked, 0, 1))
             End If
 
-            Return Cancel
+            Return bOK
 
 
         Catch ex As Exception
