@@ -388,7 +388,7 @@ Public Class frmGroupInp
                     For col = 0 To pMaxCol
                         oData2(eltList.Columns(col).DataField) = inpST(row, col)
                     Next
-                    If oData2.UpdateData(gDB.DB, CInt(-1)) = False Then
+                    If oData2.UpdateData(gDB.DB, -1) = False Then
                         errCount = errCount + 1
                         ReDim Preserve errST(errCount)
                         errST(errCount) = "エラー　" & row + 1 & "行目の更新エラー。" & oData2.ERRSTR
@@ -412,7 +412,7 @@ Public Class frmGroupInp
                     For col = pMainMaxCol + 1 To pMaxCol
                         oData2(eltList.Columns(col).DataField) = inpST(row, col)
                     Next
-                    If oData2.UpdateData(gDB.DB, CInt(-1)) = False Then
+                    If oData2.UpdateData(gDB.DB, -1) = False Then
                         errCount = errCount + 1
                         ReDim Preserve errST(errCount)
                         errST(errCount) = "エラー　" & row + 1 & "行目の更新エラー。" & oData2.ERRSTR
@@ -434,7 +434,7 @@ Public Class frmGroupInp
                     For col = pMainMaxCol + 1 To pMaxCol
                         oData2(eltList.Columns(col).DataField) = inpST(row, col)
                     Next
-                    If oData2.UpdateData(gDB.DB, CInt(-1)) = False Then
+                    If oData2.UpdateData(gDB.DB, -1) = False Then
                         errCount = errCount + 1
                         ReDim Preserve errST(errCount)
                         errST(errCount) = "エラー　" & row + 1 & "行目の更新エラー。" & oData2.ERRSTR
