@@ -43,13 +43,13 @@ Public Class frmDBItem
             Else
                 Me.cmbType.SelectedIndex = 0
             End If
-            If idx = 1 Then
+            If idx = cDBstr.FTYPE.TNun Then
                 ' The index equals the decimal digit count, 0 to 9.
                 Me.cmbDec.SelectedIndex = cDBstr.dbInt(Me.ItemInfo.Item("ITM_OPTION1"))
             Else
                 Me.cmbDec.SelectedIndex = 0
             End If
-            If idx = 1 Then
+            If idx = cDBstr.FTYPE.TNun Then
                 ' "k" in ITM_OPTION2 turns on the thousands separator.
                 Me.chkKanma.Checked = IIf(cDBstr.dbStr(Me.ItemInfo.Item("ITM_OPTION2")) = "k", True, False)
             Else
@@ -113,17 +113,17 @@ Public Class frmDBItem
         Try
             ' Only the text type uses a pick list; rows 0 to 98 of column 0 are greyed when it is
             ' off.
-            Me.eltList.Enabled = Me.cmbType.SelectedIndex = 0
+            Me.eltList.Enabled = Me.cmbType.SelectedIndex = cDBstr.FTYPE.TStr
             Me.eltList.CellRange = New GrapeCity.Win.ElTabelle.Range(0, 0, 0, 98, CType(1, GrapeCity.Win.ElTabelle.RangeStyle))
-            If Me.cmbType.SelectedIndex = 0 Then
+            If Me.cmbType.SelectedIndex = cDBstr.FTYPE.TStr Then
                 Me.eltList.CellBackColor = Color.Transparent
             Else
                 Me.eltList.CellBackColor = Color.LightGray
             End If
 
-            Me.cmbDec.Visible = Me.cmbType.SelectedIndex = 1
-            Me.lblDec.Visible = Me.cmbType.SelectedIndex = 1
-            Me.chkKanma.Visible = Me.cmbType.SelectedIndex = 1
+            Me.cmbDec.Visible = Me.cmbType.SelectedIndex = cDBstr.FTYPE.TNun
+            Me.lblDec.Visible = Me.cmbType.SelectedIndex = cDBstr.FTYPE.TNun
+            Me.chkKanma.Visible = Me.cmbType.SelectedIndex = cDBstr.FTYPE.TNun
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "ワイドベース")
         End Try
@@ -145,19 +145,19 @@ Public Class frmDBItem
 
             ItemInfo.Item("ITM_NAME") = txtName.Text
             ItemInfo.Item("ITM_TYPE") = cmbType.SelectedIndex
-            If cmbType.SelectedIndex = 1 Then
+            If cmbType.SelectedIndex = cDBstr.FTYPE.TNun Then
                 ItemInfo.Item("ITM_OPTION1") = cmbDec.SelectedIndex
             Else
                 ItemInfo.Item("ITM_OPTION1") = 0
             End If
             ' For other types ITM_OPTION2 keeps its stored value.
-            If cmbType.SelectedIndex = 1 Then
+            If cmbType.SelectedIndex = cDBstr.FTYPE.TNun Then
                 ItemInfo.Item("ITM_OPTION2") = IIf(chkKanma.Checked, "k", "")
             End If
 
             For idx = 1 To UBound(ItemInfo.pListItem)
                 tmp = Me.eltList(0, idx - 1).Text
-                If cmbType.SelectedIndex <> 0 Then
+                If cmbType.SelectedIndex <> cDBstr.FTYPE.TStr Then
                     ' Non-text types store an empty pick list.
                     ItemInfo.pListItem(idx) = ""
                 Else

@@ -45,12 +45,12 @@ Public Class frmDBconf
                     item = lv.Items.Add(cDBstr.dbStr(R.Item("ITM_NAME")))
                     item.Tag = cDBstr.dbInt(R.Item("ITM_ID"))
                     Select Case cDBstr.dbInt(R.Item("ITM_TYPE"))
-                        Case 0 : ls = item.SubItems.Add("文字")
-                        Case 1 : ls = item.SubItems.Add("数値")
-                        Case 2 : ls = item.SubItems.Add("日付")
-                        Case 3 : ls = item.SubItems.Add("時刻")
-                        Case 4 : ls = item.SubItems.Add("長い文章")
-                        Case 5 : ls = item.SubItems.Add("チェック")
+                        Case cDBstr.FTYPE.TStr : ls = item.SubItems.Add("文字")
+                        Case cDBstr.FTYPE.TNun : ls = item.SubItems.Add("数値")
+                        Case cDBstr.FTYPE.TDate : ls = item.SubItems.Add("日付")
+                        Case cDBstr.FTYPE.TTime : ls = item.SubItems.Add("時刻")
+                        Case cDBstr.FTYPE.TMemo : ls = item.SubItems.Add("長い文章")
+                        Case cDBstr.FTYPE.TBit : ls = item.SubItems.Add("チェック")
                     End Select
                     ' Gray text is the only thing marking a system field; EditItem compares the
                     ' row colour to Gray to block editing and deleting.

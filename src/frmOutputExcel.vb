@@ -484,15 +484,15 @@ Public Class frmOutputExcel
                 wSheet.Cells(n, 0).Value = cDBstr.dbStr(dr("ITM_NAME"))
                 ' An ITM_TYPE outside 0 to 5 leaves the sample cell empty.
                 Select Case cDBstr.dbInt(dr("ITM_TYPE"))
-                    Case 0, 4
+                    Case cDBstr.FTYPE.TStr, cDBstr.FTYPE.TMemo
                         wSheet.Cells(n, 1).Value = "abcd"
-                    Case 1
+                    Case cDBstr.FTYPE.TNun
                         wSheet.Cells(n, 1).Value = "123"
-                    Case 2
+                    Case cDBstr.FTYPE.TDate
                         wSheet.Cells(n, 1).Value = Format(Now, "yyyy/MM/dd")
-                    Case 3
+                    Case cDBstr.FTYPE.TTime
                         wSheet.Cells(n, 1).Value = Format(Now, "HH:mm")
-                    Case 5
+                    Case cDBstr.FTYPE.TBit
                         wSheet.Cells(n, 1).Value = "1"
                 End Select
 
@@ -518,15 +518,15 @@ Public Class frmOutputExcel
 
                 wSheet.Cells(0, nn).Value = cDBstr.dbStr(dr("ITM_NAME"))
                 Select Case cDBstr.dbInt(dr("ITM_TYPE"))
-                    Case 0, 4
+                    Case cDBstr.FTYPE.TStr, cDBstr.FTYPE.TMemo
                         wSheet.Cells(1, nn, 3, nn).Value = "abcd"
-                    Case 1
+                    Case cDBstr.FTYPE.TNun
                         wSheet.Cells(1, nn, 3, nn).Value = "123"
-                    Case 2
+                    Case cDBstr.FTYPE.TDate
                         wSheet.Cells(1, nn, 3, nn).Value = Format(Now, "yyyy/MM/dd")
-                    Case 3
+                    Case cDBstr.FTYPE.TTime
                         wSheet.Cells(1, nn, 3, nn).Value = Format(Now, "HH:mm")
-                    Case 5
+                    Case cDBstr.FTYPE.TBit
                         wSheet.Cells(1, nn, 3, nn).Value = "1"
                 End Select
 
