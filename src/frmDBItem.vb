@@ -114,7 +114,7 @@ Public Class frmDBItem
             ' Only the text type uses a pick list; rows 0 to 98 of column 0 are greyed when it is
             ' off.
             Me.eltList.Enabled = Me.cmbType.SelectedIndex = cDBstr.FTYPE.TStr
-            Me.eltList.CellRange = New GrapeCity.Win.ElTabelle.Range(0, 0, 0, 98, CType(1, GrapeCity.Win.ElTabelle.RangeStyle))
+            Me.eltList.CellRange = New GrapeCity.Win.ElTabelle.Range(0, 0, 0, 98, GrapeCity.Win.ElTabelle.RangeStyle.CellRange)
             If Me.cmbType.SelectedIndex = cDBstr.FTYPE.TStr Then
                 Me.eltList.CellBackColor = Color.Transparent
             Else
