@@ -19,12 +19,12 @@ Public Function ShowForm(ByRef iOut As Integer, ByRef sPrinter As String) As Boo
         Dim cPrinter As System.Drawing.Printing.PrintDocument  'デフォルトプリンタ名の取得　用
         Dim cPDName As String
         Try
-            rdoKey = Registry.CurrentUser.CreateSubKey("Software\JalviRel")
+            rdoKey = Registry.CurrentUser.CreateSubKey(REGPATH)
 
             ' A missing value falls back to "0". Any non-zero number selects direct printing, for
             ' example "1" gives 1.
-            iOut = CInt(Val(rdoKey.GetValue("OUTPUT_TO", "0") & ""))
-            sPrinter = rdoKey.GetValue("REG_OUTPUT_PRI") & ""
+            iOut = CInt(Val(rdoKey.GetValue(REG_OUTPUT_TO, "0") & ""))
+            sPrinter = rdoKey.GetValue(REG_OUTPUT_PRI) & ""
 
             rdoKey.Close()
 
@@ -81,10 +81,10 @@ Public Function ShowForm(ByRef iOut As Integer, ByRef sPrinter As String) As Boo
                 sPrinter = cmbPrinter.Text
 
                 'レジストリへの書き込み
-                rdoKey = Registry.CurrentUser.CreateSubKey("Software\JalviRel")
+                rdoKey = Registry.CurrentUser.CreateSubKey(REGPATH)
 
-                rdoKey.SetValue("OUTPUT_TO", iOut)
-                rdoKey.SetValue("REG_OUTPUT_PRI", sPrinter)
+                rdoKey.SetValue(REG_OUTPUT_TO, iOut)
+                rdoKey.SetValue(REG_OUTPUT_PRI, sPrinter)
 
                 rdoKey.Close()
                 ShowForm = True

@@ -2448,7 +2448,7 @@ Module modWDBFunc
             ' Heights are stored per database and per field, under
             ' HKCU\Software\JalviRel\<database name>\HEIGHT_<field>. DefH applies until a height
             ' is saved, and any error returns 30.
-            sPath = "Software\JalviRel\" & dbname
+            sPath = REGPATH & "\" & dbname
 
             sKey = "HEIGHT_" & sColName
 
@@ -2472,7 +2472,7 @@ Module modWDBFunc
 
             Dim dbname As String = System.IO.Path.GetFileNameWithoutExtension(gDBName)
 
-            sPath = "Software\JalviRel\" & dbname
+            sPath = REGPATH & "\" & dbname
 
             sKey = "HEIGHT_" & sColName
 
