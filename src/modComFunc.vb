@@ -413,7 +413,7 @@ Module modComFunc
             Dim SXcl As Object
             Dim SXlf As Object
             Dim Cl As Long
-            Dim iLen As String
+            Dim NoDrvPth As String
 
             '使えない文字
             ClList = New String() {"""", "'", "*", "/", ":", "<", ">", "?", "\\", "|"}
@@ -424,18 +424,18 @@ Module modComFunc
             CheckPathName = False
 
             FrPth = InStr(PathName, ":")    'ドライブ名があれば取り除く
-            iLen = Right(PathName, Len(PathName) - FrPth)
-            If FrPth > 0 And Left(iLen, 1) = "\" Then   'ドライブ名があれば取り除く
-                iLen = Right(PathName, Len(iLen) - 1)
+            NoDrvPth = Right(PathName, Len(PathName) - FrPth)
+            If FrPth > 0 And Left(NoDrvPth, 1) = "\" Then   'ドライブ名があれば取り除く
+                NoDrvPth = Right(PathName, Len(NoDrvPth) - 1)
             End If
 
-            If Len(iLen) = 0 Then Exit Function
+            If Len(NoDrvPth) = 0 Then Exit Function
 
             For Each SXcl In ClList
-                If InStr(iLen, SXcl) <> 0 Then Return False
+                If InStr(NoDrvPth, SXcl) <> 0 Then Return False
             Next
 
-            SXlf = Split(iLen, "\")
+            SXlf = Split(NoDrvPth, "\")
             For Cl = 0 To UBound(SXlf)
 
                 If Len(SXlf(Cl)) > 255 Or Len(SXlf(Cl)) < 1 Then Exit Function
