@@ -589,7 +589,6 @@ Module modComFunc
         Dim I As Integer    'シリアル番号
         Dim lstr As String
         Dim rstr As String
-        Dim bstr As Double
         Try
             lstr = ""
             rstr = ""
@@ -602,8 +601,7 @@ Module modComFunc
                     Exit For
                 End If
             Next
-            bstr = Val(rstr)
-            AAXXnum = CLng(bstr)
+            AAXXnum = CLng(Val(rstr))
         Catch ex As Exception
 
         End Try
@@ -888,8 +886,7 @@ Module modComFunc
     'EXCEL ACTIVEOBJECT 既に起動しているものだけを取得
     Public Function GetWorkingExcelApp() As Object
         Try
-            Dim app As Object = GetObject(, "Excel.Application")
-            Return app
+            Return GetObject(, "Excel.Application")
         Catch ex As Exception
             Return Nothing
         End Try
