@@ -781,9 +781,9 @@ Module modComFunc
             iGreen = StColor.G
             iBlue = StColor.B
 
-            GetRgbNum = CInt(iBlue * 65536 + iGreen * 256 + iRed)
+            GetRgbNum = iBlue * 65536 + iGreen * 256 + iRed
         Catch ex As Exception
-            GetRgbNum = CInt(16777215)
+            GetRgbNum = 16777215
         End Try
     End Function
 
