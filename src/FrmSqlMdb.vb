@@ -65,7 +65,7 @@ Public Class frmSqlMdb
             Dim sTableNames() As String
             Dim sRet As String
             Dim sTName As String
-            Dim bCnt As Integer
+            Dim iCnt As Integer
             Dim sPKList() As String
             Dim MFData As cDbDataMDBInp
             Dim sWHR As String
@@ -225,8 +225,8 @@ Public Class frmSqlMdb
 
                         '' データ取得
                         If MFData.NewDataCmd(cmdTMP) Then
-                            For bCnt = 0 To MFData.FCount - 1
-                                MFData(bCnt) = rsDAT(MFData.FName(bCnt))
+                            For iCnt = 0 To MFData.FCount - 1
+                                MFData(iCnt) = rsDAT(MFData.FName(iCnt))
                             Next
                             '' データ書き込み
                             If Not MFData.UpdateDataCmd(cmdTMP, IsWDB_ANUM(sTableNames(i))) Then
@@ -324,7 +324,7 @@ Public Class frmSqlMdb
 
             Dim sTableNames() As String
             Dim sRet As String
-            Dim bCnt As Integer
+            Dim iCnt As Integer
             Dim sPKList() As String
             Dim MFData As cDbDataMDBExp
             Dim sCMD3 As Object
@@ -448,8 +448,8 @@ ExpData:
 
                     '' データ取得
                     If MFData.NewDataCmd(cmdTMP) Then
-                        For bCnt = 0 To MFData.FCount - 1
-                            MFData(bCnt) = rsDAT(MFData.FName(bCnt))
+                        For iCnt = 0 To MFData.FCount - 1
+                            MFData(iCnt) = rsDAT(MFData.FName(iCnt))
                         Next
                         '' データ書き込み
                         If Not MFData.UpdateDataCmd(cmdTMP, IsWDB_ANUM(sTableNames(i)), pExcMID, pExcITMID) Then
@@ -526,7 +526,7 @@ ExpData:
         Try
             ''Command定義
             cmdDAT = Me.pSQLDB.CreateCommand
-            Dim bCnt As Integer
+            Dim iCnt As Integer
             Dim iMX As Integer = 0
 
             '' T_MainInfo
@@ -540,16 +540,16 @@ ExpData:
 
             ' Indices 0 through the largest ID, so any ID from 0 up to MAX fits as an index.
             ReDim pExcMID(iMX)
-            bCnt = 0
+            iCnt = 0
             sSQL = "SELECT M_ID FROM T_MainInfo ORDER BY M_ID"
             cmdDAT.CommandText = sSQL
             rsDAT = cmdDAT.ExecuteReader
             Do While rsDAT.Read
-                bCnt = bCnt + 1
+                iCnt = iCnt + 1
                 ' With distinct positive IDs the rank never exceeds the largest ID. Once it would,
                 ' no further ranks are stored.
-                If bCnt <= iMX Then
-                    pExcMID(cDBstr.dbInt(rsDAT("M_ID"))) = bCnt
+                If iCnt <= iMX Then
+                    pExcMID(cDBstr.dbInt(rsDAT("M_ID"))) = iCnt
                 End If
             Loop
             rsDAT.Close()
@@ -565,14 +565,14 @@ ExpData:
             rsDAT.Close()
 
             ReDim pExcITMID(iMX)
-            bCnt = 0
+            iCnt = 0
             sSQL = "SELECT ITM_ID FROM SYS_ItemInfo ORDER BY ITM_ID"
             cmdDAT.CommandText = sSQL
             rsDAT = cmdDAT.ExecuteReader
             Do While rsDAT.Read
-                bCnt = bCnt + 1
-                If bCnt <= iMX Then
-                    pExcITMID(cDBstr.dbInt(rsDAT("ITM_ID"))) = bCnt
+                iCnt = iCnt + 1
+                If iCnt <= iMX Then
+                    pExcITMID(cDBstr.dbInt(rsDAT("ITM_ID"))) = iCnt
                 End If
             Loop
             rsDAT.Close()
@@ -590,13 +590,13 @@ ExpData:
     Private Function GetTableList(ByRef sTName() As String, Optional ByVal ExpFlg As Boolean = False) As String
 
         Try
-            Dim bNum As Integer
+            Dim iNum As Integer
             Dim i As Integer
             Dim dtSCM As DataTable
             Dim sTN As String
             Dim bKeepFlg As Boolean
 
-            bNum = 0
+            iNum = 0
             dtSCM = pMDB.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
             If dtSCM.Rows.Count > 0 Then
 
@@ -617,9 +617,9 @@ ExpData:
                         bKeepFlg = IIf(bKeepFlg And UCase(sTN) <> UCase("SYS_EditInfo"), True, False)
                     End If
                     If bKeepFlg Then
-                        ReDim Preserve sTName(bNum)
-                        sTName(bNum) = sTN
-                        bNum = bNum + 1
+                        ReDim Preserve sTName(iNum)
+                        sTName(iNum) = sTN
+                        iNum = iNum + 1
                     End If
                 Next
 
@@ -948,17 +948,17 @@ ExpData:
     Public Sub GetWDB_PKList(ByVal sTB As String, _
                                 ByRef sPK() As String)
         Dim i As Integer
-        Dim bPointer As Integer
+        Dim iPointer As Integer
         Try
-            bPointer = 0
+            iPointer = 0
             ' The result always has at least one element. When the table has no key entries,
             ' sPK(0) stays Nothing. Entries come out in lookup-table order.
             ReDim sPK(0)
             For i = 1 To UBound(pFld_PK)
                 If UCase(sTB) = UCase(pFld_PK(i).TableName) Then
-                    ReDim Preserve sPK(bPointer)
-                    sPK(bPointer) = pFld_PK(i).FieldName
-                    bPointer = bPointer + 1
+                    ReDim Preserve sPK(iPointer)
+                    sPK(iPointer) = pFld_PK(i).FieldName
+                    iPointer = iPointer + 1
                 End If
             Next
         Catch ex As Exception
