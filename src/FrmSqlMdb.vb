@@ -72,9 +72,9 @@ Public Class frmSqlMdb
             Dim bExecFlg As Boolean
             Dim lID As Integer
             Dim eFname As String
-            Dim eID As String
-            Dim eFolder As String
             Dim eTitle As String
+            Dim eOrder As String
+            Dim eErr As String
 
             '' テーブル一覧取得
             sRet = ""
@@ -198,25 +198,24 @@ Public Class frmSqlMdb
                     If UCase(sTableNames(i)) = UCase("T_RefFile") Then
                         lID = cDBstr.dbInt(rsDAT("M_ID"))
                         eFname = cDBstr.dbStr(rsDAT("F_FileName"))
-                        eFolder = ""
-                        eFolder = UpDateFile(cmdTMP, lID, eFname, False)
-                        If eFolder <> "" Then
-                            eFolder = "関連ファイルの登録に失敗しました。" & eFolder & vbCrLf & "無視してこのまま続けますか？"
-                            If MsgBox(eFolder, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, Application.ProductName) = MsgBoxResult.No Then
+                        eErr = ""
+                        eErr = UpDateFile(cmdTMP, lID, eFname, False)
+                        If eErr <> "" Then
+                            eErr = "関連ファイルの登録に失敗しました。" & eErr & vbCrLf & "無視してこのまま続けますか？"
+                            If MsgBox(eErr, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, Application.ProductName) = MsgBoxResult.No Then
                                 Return False
                             End If
                         End If
                     ElseIf UCase(sTableNames(i)) = UCase("SYS_OutputExcel") Then
-                        ' eID carries EX_Title and eFolder carries EX_Order as text. The variable
-                        ' names are only reused holders.
+                        ' EX_Order is held as text in eOrder and converted back for the call.
                         eFname = cDBstr.dbStr(rsDAT("EX_FileName"))
-                        eID = cDBstr.dbStr(rsDAT("EX_Title"))
-                        eFolder = CStr(cDBstr.dbInt(rsDAT("EX_Order")))
-                        eTitle = ""
-                        eTitle = UpDateOutputExcelFile(cmdTMP, eFname, eID, CInt(eFolder))
-                        If eTitle <> "" Then
-                            eTitle = "帳票エクセルファイルの登録に失敗しました。" & eTitle & vbCrLf & "無視してこのまま続けますか？"
-                            If MsgBox(eTitle, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, Application.ProductName) = MsgBoxResult.No Then
+                        eTitle = cDBstr.dbStr(rsDAT("EX_Title"))
+                        eOrder = CStr(cDBstr.dbInt(rsDAT("EX_Order")))
+                        eErr = ""
+                        eErr = UpDateOutputExcelFile(cmdTMP, eFname, eTitle, CInt(eOrder))
+                        If eErr <> "" Then
+                            eErr = "帳票エクセルファイルの登録に失敗しました。" & eErr & vbCrLf & "無視してこのまま続けますか？"
+                            If MsgBox(eErr, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, Application.ProductName) = MsgBoxResult.No Then
                                 Return False
                             End If
                         End If
