@@ -145,13 +145,13 @@ Partial Public Class ucTableGrid
                     elsList.Columns(idx).Tag = pDispItem(i).ColType
                     If (pDispItem(i).ColType = FTYPE.TBit) Then
                         elsList.CellRange = New GrapeCity.Win.ElTabelle.Range(idx, 0, idx, elsList.MaxRows, RangeStyle.ColumnHeader)
-                        Dim ed As CheckBoxEditor = DirectCast(New CheckBoxEditor(), CheckBoxEditor)
+                        Dim ed As CheckBoxEditor = New CheckBoxEditor()
                         elsList.CellEditor = ed
                         elsList.CellAlignHorizontal = AlignHorizontal.Center
                         elsList.CellAlignVertical = AlignVertical.Center
                     ElseIf (pDispItem(i).ColType = FTYPE.TDate) Then
                         elsList.CellRange = New GrapeCity.Win.ElTabelle.Range(idx, 0, idx, elsList.MaxRows, RangeStyle.ColumnHeader)
-                        Dim ed As DateEditor = DirectCast(New DateEditor(), DateEditor)
+                        Dim ed As DateEditor = New DateEditor()
                         If pDispItem(i).Opt1 = 0 Then
                             ed.DisplayFormat = New DateDisplayFormat("yyyy/MM/dd", "{}", "{}")
                         Else
@@ -162,12 +162,12 @@ Partial Public Class ucTableGrid
                         elsList.CellAlignVertical = AlignVertical.Center
                     ElseIf (pDispItem(i).ColType = FTYPE.TBtn) Then
                         elsList.CellRange = New GrapeCity.Win.ElTabelle.Range(idx, 0, idx, elsList.MaxRows, RangeStyle.ColumnHeader)
-                        Dim ed As ButtonEditor = DirectCast(New ButtonEditor(), ButtonEditor)
+                        Dim ed As ButtonEditor = New ButtonEditor()
                         ed.Text = DispItemName(i)
                         elsList.CellEditor = ed
                     Else
                         elsList.CellRange = New GrapeCity.Win.ElTabelle.Range(idx, 0, idx, elsList.MaxRows, RangeStyle.ColumnHeader)
-                        Dim ed As TextEditor = DirectCast(New TextEditor(), TextEditor)
+                        Dim ed As TextEditor = New TextEditor()
                         ed.MultiLine = True
                         elsList.CellEditor = ed
                         elsList.CellAlignHorizontal = -1
@@ -182,7 +182,7 @@ Partial Public Class ucTableGrid
                     elsList.Columns(idx).Enabled = Not pDispItem(i).NoEdit
                     Select Case pDispItem(i).ColType
                         Case FTYPE.TStr
-                            Dim ed As TextEditor = DirectCast(New TextEditor(), TextEditor)
+                            Dim ed As TextEditor = New TextEditor()
                             ed.MultiLine = False
                             ed.WordWrap = True
                             ed.MaxLength = 150
@@ -204,7 +204,7 @@ Partial Public Class ucTableGrid
                                 elsList.CellImeMode = ImeMode.Hiragana
                             End If
                         Case FTYPE.TMemo
-                            Dim ed As TextEditor = DirectCast(New TextEditor(), TextEditor)
+                            Dim ed As TextEditor = New TextEditor()
                             ed.MultiLine = True
                             ed.WordWrap = True
                             ed.MaxLength = 5000
@@ -215,7 +215,7 @@ Partial Public Class ucTableGrid
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TNun
                             elsList.CellImeMode = ImeMode.Off
-                            Dim ed As NumberEditor = DirectCast(New NumberEditor(), NumberEditor)
+                            Dim ed As NumberEditor = New NumberEditor()
                             Dim sFT As String
                             sFT = "########0"
                             If pDispItem(i).Opt2 Then
@@ -232,7 +232,7 @@ Partial Public Class ucTableGrid
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TDate
                             elsList.CellImeMode = ImeMode.Off
-                            Dim ed As DateEditor = DirectCast(New DateEditor(), DateEditor)
+                            Dim ed As DateEditor = New DateEditor()
                             ed.MinDate = CDate("1900/1/1")
                             ed.MaxDate = CDate("2099/12/31")
                             ed.DisplayFormat = New GrapeCity.Win.ElTabelle.Editors.DateDisplayFormat("", "", "")
@@ -249,7 +249,7 @@ Partial Public Class ucTableGrid
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TTime
                             elsList.CellImeMode = ImeMode.Off
-                            Dim ed As DateEditor = DirectCast(New DateEditor(), DateEditor)
+                            Dim ed As DateEditor = New DateEditor()
                             ed.MinDate = CDate("1900/1/1")
                             ed.MaxDate = CDate("2099/12/31")
                             ed.DisplayFormat = New GrapeCity.Win.ElTabelle.Editors.DateDisplayFormat("", "", "")
@@ -262,14 +262,14 @@ Partial Public Class ucTableGrid
                         Case FTYPE.TBit
                             idx = DataToColIDX(i)
                             elsList.CellRange = New GrapeCity.Win.ElTabelle.Range(idx, 0, idx, elsList.MaxRows, RangeStyle.ColumnHeader)
-                            Dim ed As CheckBoxEditor = DirectCast(New CheckBoxEditor(), CheckBoxEditor)
+                            Dim ed As CheckBoxEditor = New CheckBoxEditor()
                             elsList.CellEditor = ed
                             elsList.CellAlignHorizontal = AlignHorizontal.Center
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TBtn
                             idx = DataToColIDX(i)
                             elsList.CellRange = New GrapeCity.Win.ElTabelle.Range(idx, 0, idx, elsList.MaxRows, RangeStyle.ColumnHeader)
-                            Dim ed As ButtonEditor = DirectCast(New ButtonEditor(), ButtonEditor)
+                            Dim ed As ButtonEditor = New ButtonEditor()
                             ed.Text = DispItemName(i)
                             elsList.CellEditor = ed
                     End Select
