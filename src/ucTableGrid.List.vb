@@ -158,7 +158,7 @@ Partial Public Class ucTableGrid
                             ed.DisplayFormat = New DateDisplayFormat("yyyy/MM/dd HH:mm", "{}", "{}")
                         End If
                         elsList.CellEditor = ed
-                        elsList.CellAlignHorizontal = -1
+                        elsList.CellAlignHorizontal = AlignHorizontal.Default
                         elsList.CellAlignVertical = AlignVertical.Center
                     ElseIf (pDispItem(i).ColType = FTYPE.TBtn) Then
                         elsList.CellRange = New GrapeCity.Win.ElTabelle.Range(idx, 0, idx, elsList.MaxRows, RangeStyle.ColumnHeader)
@@ -170,7 +170,7 @@ Partial Public Class ucTableGrid
                         Dim ed As TextEditor = New TextEditor()
                         ed.MultiLine = True
                         elsList.CellEditor = ed
-                        elsList.CellAlignHorizontal = -1
+                        elsList.CellAlignHorizontal = AlignHorizontal.Default
                         elsList.CellAlignVertical = AlignVertical.Center
                     End If
                 Next
@@ -187,7 +187,7 @@ Partial Public Class ucTableGrid
                             ed.WordWrap = True
                             ed.MaxLength = 150
                             elsList.CellEditor = ed
-                            elsList.CellAlignHorizontal = -1
+                            elsList.CellAlignHorizontal = AlignHorizontal.Default
                             elsList.CellAlignVertical = AlignVertical.Center
                             If UBound(pDispItem(i).SelItem) > 0 Then
                                 tga = New GrapeCity.Win.ElTabelle.Editors.SuperiorComboEditor()
@@ -211,7 +211,7 @@ Partial Public Class ucTableGrid
                             ed.ShowDropDown = Editors.Visibility.Always
                             elsList.CellEditor = ed
                             elsList.CellImeMode = ImeMode.Hiragana
-                            elsList.CellAlignHorizontal = -1
+                            elsList.CellAlignHorizontal = AlignHorizontal.Default
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TNun
                             elsList.CellImeMode = ImeMode.Off
@@ -228,7 +228,7 @@ Partial Public Class ucTableGrid
                             ed.DisplayFormat = New GrapeCity.Win.ElTabelle.Editors.NumberFormat(sFT)
                             ed.NegativeColor = Color.Black
                             elsList.CellEditor = ed
-                            elsList.CellAlignHorizontal = -1
+                            elsList.CellAlignHorizontal = AlignHorizontal.Default
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TDate
                             elsList.CellImeMode = ImeMode.Off
@@ -242,10 +242,10 @@ Partial Public Class ucTableGrid
                                 ed.Format = New GrapeCity.Win.ElTabelle.Editors.DateFormat("yyyy/MM/dd HH:mm", "", "")
                             End If
                             ed.ShowDropDown = GrapeCity.Win.ElTabelle.Editors.Visibility.Always
-                            ed.ShowLiterals = 2
+                            ed.ShowLiterals = Editors.ShowLiterals.Both
                             elsList.CellEditor = ed
                             elsList.CellFont = New Font("ＭＳ ゴシック", FontSize, FontStyle.Regular)
-                            elsList.CellAlignHorizontal = -1
+                            elsList.CellAlignHorizontal = AlignHorizontal.Default
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TTime
                             elsList.CellImeMode = ImeMode.Off
@@ -254,10 +254,10 @@ Partial Public Class ucTableGrid
                             ed.MaxDate = CDate("2099/12/31")
                             ed.DisplayFormat = New GrapeCity.Win.ElTabelle.Editors.DateDisplayFormat("", "", "")
                             ed.Format = New GrapeCity.Win.ElTabelle.Editors.DateFormat("HH:mm", "", "")
-                            ed.ShowLiterals = 2
+                            ed.ShowLiterals = Editors.ShowLiterals.Both
                             elsList.CellEditor = ed
                             elsList.CellFont = New Font("ＭＳ ゴシック", FontSize, FontStyle.Regular)
-                            elsList.CellAlignHorizontal = -1
+                            elsList.CellAlignHorizontal = AlignHorizontal.Default
                             elsList.CellAlignVertical = AlignVertical.Center
                         Case FTYPE.TBit
                             idx = DataToColIDX(i)
