@@ -164,7 +164,7 @@ Partial Public Class ucTableGrid
             oST.Cells(0, 0, MaxRow, aC - 1).Borders(BordersIndex.InsideVertical).LineStyle = LineStyle.Continuous
             oST.Cells(0, 0, MaxRow, aC - 1).Borders(BordersIndex.InsideHorizontal).LineStyle = LineStyle.Continuous
 
-            oST.Cells(0, 0, 0, aC - 1).HorizontalAlignment = 2
+            oST.Cells(0, 0, 0, aC - 1).HorizontalAlignment = HAlign.Center
             oST.Cells(0, 0, 0, aC - 1).VerticalAlignment = VAlign.Center
             oST.Cells(0, 0, 0, aC - 1).Interior.Color = Color.FromArgb(153, 204, 255)
 
