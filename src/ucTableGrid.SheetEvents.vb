@@ -43,7 +43,7 @@ Partial Public Class ucTableGrid
             Dim Skey1(0) As GrapeCity.Win.ElTabelle.KeyAction
             ' Return is registered as a grid shortcut, so its behaviour is decided in
             ' eltList_ShortCutNotifyEnter rather than by the grid's default handling.
-            Skey1(0) = -1
+            Skey1(0) = GrapeCity.Win.ElTabelle.KeyAction.None
             Dim skret As New GrapeCity.Win.ElTabelle.ShortCut(Keys.Return, Skey1)
             AddHandler skret.ShortCutNotify, AddressOf eltList_ShortCutNotifyEnter
             elsList.ShortCuts.Add(skret)
@@ -117,12 +117,12 @@ Partial Public Class ucTableGrid
     End Sub
     Private Sub elsFind_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles elsFind.KeyUp
         Try
-            ' Key value 46 is Delete. In dropdown columns 0 and 1 it resets the cell to 0 instead
-            ' of clearing the text.
-            If elsFind.ActivePosition.Column = 0 AndAlso e.KeyValue = 46 Then
+            ' In dropdown columns 0 and 1, Delete resets the cell to 0 instead of clearing the
+            ' text.
+            If elsFind.ActivePosition.Column = 0 AndAlso e.KeyValue = Keys.Delete Then
                 elsFind.ActiveCell.Value = 0
             End If
-            If elsFind.ActivePosition.Column = 1 AndAlso e.KeyValue = 46 Then
+            If elsFind.ActivePosition.Column = 1 AndAlso e.KeyValue = Keys.Delete Then
                 elsFind.ActiveCell.Value = 0
             End If
         Catch ex As Exception
