@@ -190,7 +190,7 @@ Partial Public Class ucTableGrid
                             If Val(elsList.Columns(elsList.ActivePosition.Column + i + mCanc).Tag & "") = 99999 Then
                                 mCanc = mCanc + 1
                             Else
-                                If Val(elsList.Columns(elsList.ActivePosition.Column + i + mCanc).Tag & "") = 100 Then        'ボタン列のときは中間の１列読み飛ばし
+                                If Val(elsList.Columns(elsList.ActivePosition.Column + i + mCanc).Tag & "") = FTYPE.TBtn Then        'ボタン列のときは中間の１列読み飛ばし
                                     mCanc = mCanc + 1
                                     i = i - 1
                                 Else
@@ -285,7 +285,7 @@ Partial Public Class ucTableGrid
                             ' Columns before UBound(pPKItem) are included only while visible
                             ' (width > 0). Later columns are included even when hidden. Button
                             ' columns (tag 100) are never included.
-                            If (i >= UBound(pPKItem) Or elsList.Columns(i).Width > 0) AndAlso Val(elsList.Columns(i).Tag & "") <> 100 Then
+                            If (i >= UBound(pPKItem) Or elsList.Columns(i).Width > 0) AndAlso Val(elsList.Columns(i).Tag & "") <> FTYPE.TBtn Then
                                 mTmp = elsList.ColumnHeaders(i).Caption
                                 mWork = mWork & IIf(mWork = "", "", ControlChars.Tab) & mTmp
                                 mTmp = ConvCsvStrRev(mTmp)
@@ -306,7 +306,7 @@ Partial Public Class ucTableGrid
                             ProgressBar1.Value = mLine
                         End If
                         For mCol = mSelLeft To mSelRight
-                            If (mCol >= UBound(pPKItem) Or elsList.Columns(mCol).Width > 0) AndAlso Val(elsList.Columns(mCol).Tag & "") <> 100 Then
+                            If (mCol >= UBound(pPKItem) Or elsList.Columns(mCol).Width > 0) AndAlso Val(elsList.Columns(mCol).Tag & "") <> FTYPE.TBtn Then
                                 mTmp = elsList(mCol, mRow).Text
                                 If Val(elsList.Columns(mCol).Tag & "") = FTYPE.TBit Then
                                     ' A blank cell copies as 0. Other text must convert to
