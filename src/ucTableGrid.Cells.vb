@@ -55,12 +55,12 @@ Partial Public Class ucTableGrid
                             arryOp(4) = "条件1、2の間"
                             arryOp(5) = "値なし"
                             ReDim arryOpVal(5)
-                            arryOpVal(0) = 1
-                            arryOpVal(1) = 2
-                            arryOpVal(2) = 3
-                            arryOpVal(3) = 4
-                            arryOpVal(4) = 5
-                            arryOpVal(5) = 6
+                            arryOpVal(0) = FAGREE.Part
+                            arryOpVal(1) = FAGREE.Agree
+                            arryOpVal(2) = FAGREE.Over
+                            arryOpVal(3) = FAGREE.Under
+                            arryOpVal(4) = FAGREE.Between
+                            arryOpVal(5) = FAGREE.Null
 
                         Case cDBstr.FTYPE.TNun
                             ReDim arryOp(4)
@@ -70,11 +70,11 @@ Partial Public Class ucTableGrid
                             arryOp(3) = "条件1、2の間"
                             arryOp(4) = "値なし"
                             ReDim arryOpVal(4)
-                            arryOpVal(0) = 2
-                            arryOpVal(1) = 3
-                            arryOpVal(2) = 4
-                            arryOpVal(3) = 5
-                            arryOpVal(4) = 6
+                            arryOpVal(0) = FAGREE.Agree
+                            arryOpVal(1) = FAGREE.Over
+                            arryOpVal(2) = FAGREE.Under
+                            arryOpVal(3) = FAGREE.Between
+                            arryOpVal(4) = FAGREE.Null
                         Case cDBstr.FTYPE.TDate, cDBstr.FTYPE.TTime
                             ReDim arryOp(4)
                             arryOp(0) = "一致"
@@ -83,32 +83,32 @@ Partial Public Class ucTableGrid
                             arryOp(3) = "条件1、2の間"
                             arryOp(4) = "値なし"
                             ReDim arryOpVal(4)
-                            arryOpVal(0) = 2
-                            arryOpVal(1) = 3
-                            arryOpVal(2) = 4
-                            arryOpVal(3) = 5
-                            arryOpVal(4) = 6
+                            arryOpVal(0) = FAGREE.Agree
+                            arryOpVal(1) = FAGREE.Over
+                            arryOpVal(2) = FAGREE.Under
+                            arryOpVal(3) = FAGREE.Between
+                            arryOpVal(4) = FAGREE.Null
                         Case cDBstr.FTYPE.TBit
                             ReDim arryOp(1)
                             arryOp(0) = "チェック"
                             arryOp(1) = "未チェック"
                             ReDim arryOpVal(1)
-                            arryOpVal(0) = 7
-                            arryOpVal(1) = 8
+                            arryOpVal(0) = FAGREE.Check
+                            arryOpVal(1) = FAGREE.NoCheck
                         Case cDBstr.FTYPE.TMemo
                             ReDim arryOp(2)
                             arryOp(0) = "含む"
                             arryOp(1) = "一致"
                             arryOp(2) = "値なし"
                             ReDim arryOpVal(2)
-                            arryOpVal(0) = 1
-                            arryOpVal(1) = 2
-                            arryOpVal(2) = 6
+                            arryOpVal(0) = FAGREE.Part
+                            arryOpVal(1) = FAGREE.Agree
+                            arryOpVal(2) = FAGREE.Null
                         Case cDBstr.FTYPE.TOLE
                             ReDim arryOp(0)
                             arryOp(0) = "含む"
                             ReDim arryOpVal(0)
-                            arryOpVal(0) = 1
+                            arryOpVal(0) = FAGREE.Part
                     End Select
 
                     For iObj = 0 To UBound(arryOp)
@@ -162,25 +162,25 @@ Partial Public Class ucTableGrid
                     ReDim arryOp(0)
                     arryOp(0) = ""
                     Select Case iOp
-                        Case 1, 2
+                        Case FAGREE.Part, FAGREE.Agree
                             elsFind.CellRange = New Range(2, iRow, 11, iRow, RangeStyle.Value)
                             elsFind.CellEnabled = True
-                        Case 3, 4
+                        Case FAGREE.Over, FAGREE.Under
                             elsFind.CellRange = New Range(3, iRow, 11, iRow, RangeStyle.Value)
                             elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
                             elsFind.CellRange = New Range(2, iRow, 2, iRow, RangeStyle.Value)
                             elsFind.CellEnabled = True
-                        Case 5
+                        Case FAGREE.Between
                             elsFind.CellRange = New Range(4, iRow, 11, iRow, RangeStyle.Value)
                             elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
                             elsFind.CellRange = New Range(2, iRow, 3, iRow, RangeStyle.Value)
                             elsFind.CellEnabled = True
-                        Case 0, 6, 7, 8
+                        Case FAGREE.Non, FAGREE.Null, FAGREE.Check, FAGREE.NoCheck
                             elsFind.CellRange = New Range(2, iRow, 11, iRow, RangeStyle.Value)
                             elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
                     End Select
 
-                    If iOp >= 1 And iOp <= 5 Then
+                    If iOp >= FAGREE.Part And iOp <= FAGREE.Between Then
                         Select Case iFType
                             Case cDBstr.FTYPE.TStr, cDBstr.FTYPE.TMemo, cDBstr.FTYPE.TOLE
                                 lvkey = elsFind(0, iRow).Value
