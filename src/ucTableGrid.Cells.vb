@@ -18,7 +18,7 @@ Partial Public Class ucTableGrid
             Dim arryOp() As String
             Dim arryOpVal() As Integer
 
-            Dim lvkey As String
+            Dim sIdx As String
             Dim sFc As String
 
             If iCol = 0 Then
@@ -27,18 +27,18 @@ Partial Public Class ucTableGrid
                 elsFind.CellRange = New Range(1, iRow, 11, iRow, RangeStyle.Value)
                 elsFind.Clear(elsFind.CellRange, DataTransferMode.Value)
                 elsFind.CellEnabled = False
-                Dim incll As New Editors.TextEditor
-                elsFind.CellEditor = incll
-                Dim palet As Position = elsFind.ActivePosition
+                Dim txtEd As New Editors.TextEditor
+                elsFind.CellEditor = txtEd
+                Dim posSave As Position = elsFind.ActivePosition
                 elsFind.ActivePosition = New Position(0, iRow)
 
-                lvkey = elsFind.ActiveCell.Value
+                sIdx = elsFind.ActiveCell.Value
 
-                If CDbl(lvkey) > 0 Then
+                If CDbl(sIdx) > 0 Then
                     elsFind.CellPosition = New Position(iCol, iRow)
                     ValList = CType(elsFind.CellEditor, Editors.SuperiorComboEditor)
-                    sFc = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Value
-                    iFType = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Image
+                    sFc = CType(ValList.Items(CInt(sIdx)), Editors.ListItemBase).Value
+                    iFType = CType(ValList.Items(CInt(sIdx)), Editors.ListItemBase).Image
 
                     ReDim arryOp(0)
                     arryOp(0) = ""
@@ -112,9 +112,9 @@ Partial Public Class ucTableGrid
                     End Select
 
                     For iObj = 0 To UBound(arryOp)
-                        lvkey = OpKind.Items.Add(arryOp(iObj))
-                        CType(OpKind.Items(CInt(lvkey)), Editors.ListItemBase).Value = arryOpVal(iObj)
-                        CType(OpKind.Items(CInt(lvkey)), Editors.ListItemBase).Image = iFType
+                        sIdx = OpKind.Items.Add(arryOp(iObj))
+                        CType(OpKind.Items(CInt(sIdx)), Editors.ListItemBase).Value = arryOpVal(iObj)
+                        CType(OpKind.Items(CInt(sIdx)), Editors.ListItemBase).Image = iFType
                     Next iObj
 
                     OpKind.ItemHeight = CInt(FRowHeight)
@@ -130,34 +130,34 @@ Partial Public Class ucTableGrid
                 End If
                 ChangeFindList(1, iRow)
 
-                elsFind.ActivePosition = palet
+                elsFind.ActivePosition = posSave
             End If
 
             If iCol = 1 Then
                 elsFind.Redraw = False
 
-                Dim iData(9) As String
-                Dim otmp As Integer
-                For otmp = 0 To 9
-                    iData(otmp) = elsFind(otmp + 2, iRow).Text + ""
+                Dim sData(9) As String
+                Dim ii As Integer
+                For ii = 0 To 9
+                    sData(ii) = elsFind(ii + 2, iRow).Text + ""
                 Next
 
                 elsFind.CellRange = New Range(2, iRow, 11, iRow, RangeStyle.Value)
                 elsFind.CellEnabled = False
-                Dim incll As New Editors.TextEditor
-                elsFind.CellEditor = incll
+                Dim txtEd As New Editors.TextEditor
+                elsFind.CellEditor = txtEd
                 elsFind.CellFont = New System.Drawing.Font(elsFind.Font.Name, FontSize, FontStyle.Regular)
 
-                Dim palet As Position = elsFind.ActivePosition
+                Dim posSave As Position = elsFind.ActivePosition
                 elsFind.ActivePosition = New Position(1, iRow)
 
-                lvkey = elsFind.ActiveCell.Value
+                sIdx = elsFind.ActiveCell.Value
 
-                If CStr(elsFind(1, iRow).Value) <> "" AndAlso CDbl(lvkey) >= 0 Then
+                If CStr(elsFind(1, iRow).Value) <> "" AndAlso CDbl(sIdx) >= 0 Then
                     elsFind.CellPosition = New Position(iCol, iRow)
                     ValList = CType(elsFind.CellEditor, Editors.SuperiorComboEditor)
-                    iOp = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Value
-                    iFType = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Image
+                    iOp = CType(ValList.Items(CInt(sIdx)), Editors.ListItemBase).Value
+                    iFType = CType(ValList.Items(CInt(sIdx)), Editors.ListItemBase).Image
 
                     ReDim arryOp(0)
                     arryOp(0) = ""
@@ -183,24 +183,24 @@ Partial Public Class ucTableGrid
                     If iOp >= FAGREE.Part And iOp <= FAGREE.Between Then
                         Select Case iFType
                             Case cDBstr.FTYPE.TStr, cDBstr.FTYPE.TMemo, cDBstr.FTYPE.TOLE
-                                lvkey = elsFind(0, iRow).Value
+                                sIdx = elsFind(0, iRow).Value
                                 ValList = CType(elsFind(0, iRow).Editor, Editors.SuperiorComboEditor)
-                                iID = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Description
+                                iID = CType(ValList.Items(CInt(sIdx)), Editors.ListItemBase).Description
                                 If UBound(pFindItem(iID).SelItem) > 0 Then
-                                    Dim dndc As New Editors.SuperiorComboEditor
+                                    Dim cmbSel As New Editors.SuperiorComboEditor
                                     For iObj = 1 To UBound(pFindItem(iID).SelItem)
-                                        dndc.Items.Add(pFindItem(iID).SelItem(iObj))
+                                        cmbSel.Items.Add(pFindItem(iID).SelItem(iObj))
                                     Next iObj
-                                    dndc.ItemHeight = CInt(FRowHeight)
-                                    dndc.MaxDropDownItems = 8
-                                    dndc.Editable = True
-                                    elsFind.CellEditor = dndc
-                                    For otmp = 0 To 9
-                                        elsFind(otmp + 2, iRow).Text = iData(otmp)
+                                    cmbSel.ItemHeight = CInt(FRowHeight)
+                                    cmbSel.MaxDropDownItems = 8
+                                    cmbSel.Editable = True
+                                    elsFind.CellEditor = cmbSel
+                                    For ii = 0 To 9
+                                        elsFind(ii + 2, iRow).Text = sData(ii)
                                     Next
 
                                 End If
-                                sFc = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Content
+                                sFc = CType(ValList.Items(CInt(sIdx)), Editors.ListItemBase).Content
                                 If InStr(sFc, "番号", CompareMethod.Text) > 0 Or InStr(sFc, "ID", CompareMethod.Text) > 0 Then
                                     elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
                                 Else
@@ -208,45 +208,45 @@ Partial Public Class ucTableGrid
                                 End If
                             Case cDBstr.FTYPE.TNun
                                 elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
-                                Dim kkf As New Editors.NumberEditor
-                                Dim elem As String = "########0"
-                                lvkey = elsFind(0, iRow).Value
+                                Dim ed As New Editors.NumberEditor
+                                Dim sFT As String = "########0"
+                                sIdx = elsFind(0, iRow).Value
                                 ValList = CType(elsFind(0, iRow).Editor, Editors.SuperiorComboEditor)
-                                iID = CType(ValList.Items(CInt(lvkey)), Editors.ListItemBase).Description
-                                If pFindItem(iID).Opt2 Then elem = "###,###,##0"
-                                If pFindItem(iID).Opt1 > 0 Then elem &= "." & New String("0"c, pFindItem(iID).Opt1)
-                                kkf.Format = New Editors.NumberFormat(elem, "", "", "-", "", "", "")
-                                kkf.DisplayFormat = New Editors.NumberFormat(elem, "", "", "-", "", "", "")
-                                kkf.NegativeColor = Color.Black
-                                elsFind.CellEditor = kkf
+                                iID = CType(ValList.Items(CInt(sIdx)), Editors.ListItemBase).Description
+                                If pFindItem(iID).Opt2 Then sFT = "###,###,##0"
+                                If pFindItem(iID).Opt1 > 0 Then sFT &= "." & New String("0"c, pFindItem(iID).Opt1)
+                                ed.Format = New Editors.NumberFormat(sFT, "", "", "-", "", "", "")
+                                ed.DisplayFormat = New Editors.NumberFormat(sFT, "", "", "-", "", "", "")
+                                ed.NegativeColor = Color.Black
+                                elsFind.CellEditor = ed
                             Case cDBstr.FTYPE.TDate
                                 elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
-                                Dim kkf As New Editors.DateEditor
-                                kkf.MinDate = CDate("1900/1/1")
-                                kkf.MaxDate = CDate("2099/12/31")
-                                kkf.DisplayFormat = New Editors.DateDisplayFormat("", "", "")
-                                kkf.Format = New Editors.DateFormat("yyyy/MM/dd", "", "")
-                                kkf.ShowDropDown = Editors.Visibility.Visible
-                                kkf.ShowLiterals = Editors.ShowLiterals.None
-                                kkf.SpinOnKeys = True
-                                elsFind.CellEditor = kkf
+                                Dim ed As New Editors.DateEditor
+                                ed.MinDate = CDate("1900/1/1")
+                                ed.MaxDate = CDate("2099/12/31")
+                                ed.DisplayFormat = New Editors.DateDisplayFormat("", "", "")
+                                ed.Format = New Editors.DateFormat("yyyy/MM/dd", "", "")
+                                ed.ShowDropDown = Editors.Visibility.Visible
+                                ed.ShowLiterals = Editors.ShowLiterals.None
+                                ed.SpinOnKeys = True
+                                elsFind.CellEditor = ed
                                 elsFind.CellFont = New System.Drawing.Font("ＭＳ ゴシック", FontSize, FontStyle.Regular)
                             Case cDBstr.FTYPE.TTime
                                 elsFind.CellImeMode = System.Windows.Forms.ImeMode.Off
-                                Dim kkf As New Editors.DateEditor
-                                kkf.MinDate = CDate("1900/1/1")
-                                kkf.MaxDate = CDate("2099/12/31")
-                                kkf.DisplayFormat = New Editors.DateDisplayFormat("", "", "")
-                                kkf.Format = New Editors.DateFormat("HH:mm", "", "")
-                                kkf.ShowLiterals = Editors.ShowLiterals.Both
-                                elsFind.CellEditor = kkf
+                                Dim ed As New Editors.DateEditor
+                                ed.MinDate = CDate("1900/1/1")
+                                ed.MaxDate = CDate("2099/12/31")
+                                ed.DisplayFormat = New Editors.DateDisplayFormat("", "", "")
+                                ed.Format = New Editors.DateFormat("HH:mm", "", "")
+                                ed.ShowLiterals = Editors.ShowLiterals.Both
+                                elsFind.CellEditor = ed
                                 elsFind.CellFont = New System.Drawing.Font("ＭＳ ゴシック", FontSize, FontStyle.Regular)
                             Case cDBstr.FTYPE.TBit
                         End Select
                     End If
                 End If
 
-                elsFind.ActivePosition = palet
+                elsFind.ActivePosition = posSave
             End If
 
 
@@ -260,23 +260,23 @@ Partial Public Class ucTableGrid
     Private Sub PaintRowColor()
         Try
             Dim iY As Integer
-            Dim iBk As Boolean
+            Dim bChk As Boolean
             Dim iObj As Integer
 
-            Dim iop As Integer = elsList.TopLeft.Row
-            Dim inb As Integer = elsList.BottomRight.Row
+            Dim iTop As Integer = elsList.TopLeft.Row
+            Dim iBtm As Integer = elsList.BottomRight.Row
 
             If UBound(pRowColor) > 0 Then
-                For iY = inb To iop Step -1
-                    iBk = False
+                For iY = iBtm To iTop Step -1
+                    bChk = False
                     For iObj = 1 To UBound(pRowColor)
                         If elsList(pRowColor(iObj).ColNum, iY).Text = pRowColor(iObj).Value Then
                             elsList.Rows(iY).BackColor = pRowColor(iObj).BKColor
-                            iBk = True
+                            bChk = True
                             Exit For
                         End If
                     Next iObj
-                    If Not iBk Then
+                    If Not bChk Then
                         elsList.Rows(iY).BackColor = Color.Transparent
                     End If
                 Next iY
