@@ -66,10 +66,10 @@ Partial Public Class ucTableGrid
             Dim C As Integer = elsList.ActivePosition.Column
             ' Column Tag must hold an FTYPE value. An empty Tag makes CInt throw, and the key is
             ' then silently ignored.
-            Dim iCol As cDBstr.FTYPE = CInt(elsList.Columns(C).Tag)
+            Dim iFType As cDBstr.FTYPE = CInt(elsList.Columns(C).Tag)
             ' In a memo column that is being edited, Return is turned into Ctrl+Enter. Outside
             ' editing it moves down one row. Otherwise it only ends the edit.
-            If iCol = cDBstr.FTYPE.TMemo And elsList.EditState = True Then
+            If iFType = cDBstr.FTYPE.TMemo And elsList.EditState = True Then
                 My.Computer.Keyboard.SendKeys("^{ENTER}")
             Else
                 If elsList.EditState = False Then
