@@ -42,7 +42,7 @@ Public Class frmMainInp
             End If
 
             'シートの設定
-            eltList.CellRange = New GrapeCity.Win.ElTabelle.Range(0, 0, eltList.MaxColumns, eltList.MaxRows, CType(4, GrapeCity.Win.ElTabelle.RangeStyle))
+            eltList.CellRange = New GrapeCity.Win.ElTabelle.Range(0, 0, eltList.MaxColumns, eltList.MaxRows, GrapeCity.Win.ElTabelle.RangeStyle.AllCells)
             eltList.CellFont = New Font(eltList.Font.Name, gV_LIST_FS, FontStyle.Regular)
             eltList.ColumnHeaders.Font = New Font(eltList.Font.Name, gV_LIST_FS, FontStyle.Regular)
             eltList.RowHeaders.Font = New Font(eltList.Font.Name, gV_LIST_FS, FontStyle.Regular)
@@ -610,13 +610,13 @@ Public Class frmMainInp
             tsbShowFile.Checked = gV_Main_File
 
             ReDim Key(0)
-            Key(0) = CType(-1, GrapeCity.Win.ElTabelle.KeyAction)
+            Key(0) = GrapeCity.Win.ElTabelle.KeyAction.None
             shc = New GrapeCity.Win.ElTabelle.ShortCut(System.Windows.Forms.Keys.Enter, Key)
             AddHandler shc.ShortCutNotify, AddressOf eltList_ShortCutNotifyEnter
             eltList.ShortCuts.Add(shc)
 
             Dim Key1(0) As GrapeCity.Win.ElTabelle.KeyAction
-            Key1(0) = CType(14, GrapeCity.Win.ElTabelle.KeyAction)
+            Key1(0) = GrapeCity.Win.ElTabelle.KeyAction.EnterCellMode
             eltList.ShortCuts.Add(Keys.F2, Key1)
 
             Furigana1 = eltList.Ime
@@ -833,7 +833,7 @@ Public Class frmMainInp
         Dim MNAME As String
 
         Try
-            If e.ClippingAction = CType(2, GrapeCity.Win.ElTabelle.ClippingAction) Then
+            If e.ClippingAction = GrapeCity.Win.ElTabelle.ClippingAction.Paste Then
                 If pUK > 1 Then
                     e.Cancel = True
                     Exit Sub

@@ -408,9 +408,9 @@ Public Class frmRelationInp
             ts_LogView.Enabled = False
             Dim vAction() As GrapeCity.Win.ElTabelle.KeyAction
             ReDim vAction(0)
-            ' Action -1 removes the grid's own Enter behaviour, so eltList_ShortCutNotifyEnter
+            ' KeyAction.None removes the grid's own Enter behaviour, so eltList_ShortCutNotifyEnter
             ' alone decides what Enter does.
-            vAction(0) = CType(-1, GrapeCity.Win.ElTabelle.KeyAction)   '無効
+            vAction(0) = GrapeCity.Win.ElTabelle.KeyAction.None   '無効
             Dim sc As GrapeCity.Win.ElTabelle.ShortCut
             'ユーザーショートカットの設定
             sc = New GrapeCity.Win.ElTabelle.ShortCut(Keys.Enter, vAction)
@@ -504,9 +504,9 @@ Public Class frmRelationInp
         Dim vLogOP As String
 
         Try
-            ' Action 2 is blocked for users above U_KIND 1. Every other action is logged as a copy
+            ' Paste is blocked for users above U_KIND 1. Every other action is logged as a copy
             ' to the clipboard, with -1 for both IDs.
-            If e.ClippingAction = 2 Then
+            If e.ClippingAction = GrapeCity.Win.ElTabelle.ClippingAction.Paste Then
                 If pUK > 1 Then
                     e.Cancel = True
                 End If
