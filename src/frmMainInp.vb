@@ -114,7 +114,7 @@ Public Class frmMainInp
             '値 
             For i = 0 To UBound(ITEMS)
                 FIELD = dbStr(ITEMS(i)("ITM_FIELD"))
-                If dbStr(ITEMS(i)("ITM_TYPE")) <> 5 Then
+                If dbStr(ITEMS(i)("ITM_TYPE")) <> cDBstr.FTYPE.TBit Then
                     eltList(0, i).Text = dbStr(pMainInfo.Item(FIELD))
                 Else
                     BVal = dbBoo(pMainInfo.Item(FIELD))
@@ -146,7 +146,7 @@ Public Class frmMainInp
 
             Call GetItemInfo(ITEMS, 0)
             For i = 0 To UBound(ITEMS)
-                If dbStr(ITEMS(i)("ITM_TYPE")) <> 5 Then
+                If dbStr(ITEMS(i)("ITM_TYPE")) <> cDBstr.FTYPE.TBit Then
                     pMainInfo.Item(dbStr(ITEMS(i)("ITM_FIELD"))) = eltList(0, i).Text
                 Else
                     BVal = dbBoo(IIf(eltList(0, i).Value = 1, True, False))
@@ -187,7 +187,7 @@ Public Class frmMainInp
             '値 
             Call GetItemInfo(ITEMS, 0)
             For i = 0 To UBound(ITEMS)
-                If dbStr(ITEMS(i)("ITM_TYPE")) <> 5 Then
+                If dbStr(ITEMS(i)("ITM_TYPE")) <> cDBstr.FTYPE.TBit Then
                     pMainInfo.Item(dbStr(ITEMS(i)("ITM_FIELD"))) = eltList(0, i).Text
                 Else
                     BVal = dbBoo(IIf(eltList(0, i).Value = 1, True, False))

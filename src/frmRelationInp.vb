@@ -144,11 +144,11 @@ Public Class frmRelationInp
 
             'データの表示
             pMainRelationInfo = pMR
-            ' Type 5 items hold a Boolean and are shown as cell value 1 or 0. All other types are
+            ' TBit items hold a Boolean and are shown as cell value 1 or 0. All other types are
             ' copied as text.
             For i = 0 To UBound(vItem)
                 vField = dbStr(vItem(i).Item("ITM_FIELD"))
-                If dbStr(vItem(i).Item("ITM_TYPE")) <> 5 Then
+                If dbStr(vItem(i).Item("ITM_TYPE")) <> FTYPE.TBit Then
                     eltList(0, i).Text = dbStr(pMainRelationInfo.Item(vField))
                 Else
                     vVAL = dbBoo(pMainRelationInfo.Item(vField))
@@ -190,7 +190,7 @@ Public Class frmRelationInp
 
             '関連情報クラスの作成
             For i = 0 To UBound(vItem)
-                If dbStr(vItem(i).Item("ITM_TYPE")) <> 5 Then
+                If dbStr(vItem(i).Item("ITM_TYPE")) <> FTYPE.TBit Then
                     pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = eltList(0, i).Text
                 Else
                     Bool = dbBoo(IIf(eltList(0, i).Value = 1, True, False))
@@ -254,7 +254,7 @@ Public Class frmRelationInp
 
             '関連情報クラスの作成
             For i = 0 To UBound(vItem)
-                If dbStr(vItem(i).Item("ITM_TYPE")) <> 5 Then
+                If dbStr(vItem(i).Item("ITM_TYPE")) <> FTYPE.TBit Then
                     pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = eltList(0, i).Text
                 Else
                     Bool = dbBoo(IIf(eltList(0, i).Value = 1, True, False))
