@@ -199,7 +199,7 @@ Public Class frmMainInp
                 Msg = "値が更新されています。保存しますか？"
 
 
-                Ret = MsgBox(Msg, MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, "ワイドベース")
+                Ret = MsgBox(Msg, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "ワイドベース")
                 Select Case Ret
                     Case MsgBoxResult.Yes
                         If UpdateMain() = False Then Return False
