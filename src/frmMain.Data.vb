@@ -36,9 +36,9 @@ Partial Public Class frmMain
 
             'DBアップデート処理追加
             Dim cmd As System.Data.OleDb.OleDbCommand = Nothing
-            Dim s1 As String = "UPDATE SYS_Configuration SET CNF_Value = CNF_Value WHERE CNF_ID = 'DBVERSION'"
+            Dim sSQL As String = "UPDATE SYS_Configuration SET CNF_Value = CNF_Value WHERE CNF_ID = 'DBVERSION'"
             cmd = gDB.DB.CreateCommand
-            cmd.CommandText = s1
+            cmd.CommandText = sSQL
             Try
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
@@ -126,9 +126,9 @@ Partial Public Class frmMain
 
             'DBアップデート処理追加
             Dim cmd As System.Data.OleDb.OleDbCommand = Nothing
-            Dim s1 As String = "UPDATE SYS_Configuration SET CNF_Value = CNF_Value WHERE CNF_ID = 'DBVERSION'"
+            Dim sSQL As String = "UPDATE SYS_Configuration SET CNF_Value = CNF_Value WHERE CNF_ID = 'DBVERSION'"
             cmd = gDB.DB.CreateCommand
-            cmd.CommandText = s1
+            cmd.CommandText = sSQL
             Try
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
@@ -424,9 +424,9 @@ Partial Public Class frmMain
 
             tgMain.elsList.Focus()
 
-            Dim sList As String = "M_ID IS NOT NULL"
+            Dim sWhere As String = "M_ID IS NOT NULL"
             If pnlBunrui.Visible And treBunrui.SelectedNode IsNot Nothing Then
-                If treBunrui.SelectedNode.Tag <> "" Then sList = sList & " AND " & treBunrui.SelectedNode.Tag
+                If treBunrui.SelectedNode.Tag <> "" Then sWhere = sWhere & " AND " & treBunrui.SelectedNode.Tag
             End If
             tgMain.OrderStr = "M_ID DESC"
 
@@ -445,7 +445,7 @@ Partial Public Class frmMain
                 pKanaSort = False
             End If
 
-            tgMain.WhereStr = sList
+            tgMain.WhereStr = sWhere
             tgMain.UpdateList()
 
             tgMain.elsList.FreezeColumns = IIf(tgMain.elsList.Columns.Count > 3, 3, 0)
