@@ -30,8 +30,8 @@ Public Class frmRelationInp
 
         Dim vMName As String
         Dim vMsg As String
-        Dim Bool As Boolean
-        Dim vMK As Integer
+        Dim vSetOK As Boolean
+        Dim vOpt1 As Integer
 
         Try
             pLoadFlg = True
@@ -87,7 +87,7 @@ Public Class frmRelationInp
                 End If
             End If
 
-            vMK = dbInt(gUser.Item("U_OPTION1"))
+            vOpt1 = dbInt(gUser.Item("U_OPTION1"))
 
             ' Save needs U_KIND 1 or below and no read-only flag. Excel export also needs
             ' U_OPTION1 to be 0.
@@ -96,7 +96,7 @@ Public Class frmRelationInp
             Else
                 tsbSave.Enabled = False
             End If
-            tsbPrint.Enabled = (pUK <= 2) And (vMK = 0)
+            tsbPrint.Enabled = (pUK <= 2) And (vOpt1 = 0)
             eltList.AllowClipboard = (pUK <= 2)
             ' The edit lock is taken only for an existing record. A new record gets its lock in
             ' UpdateRel after its first save.
@@ -105,8 +105,8 @@ Public Class frmRelationInp
             End If
 
             ' The form is shown only when the grid fills without error. Otherwise it stays hidden.
-            Bool = SetData(vMR)
-            If Bool = True Then
+            vSetOK = SetData(vMR)
+            If vSetOK = True Then
                 If vMName <> "" Then
                     Me.Text = "対応履歴 [" & vMName & "]"
                 Else
@@ -176,13 +176,13 @@ Public Class frmRelationInp
         Dim vMID As Integer
         Dim vMName As String
         Dim vLogOP As String
-        Dim vItole As String
-        Dim Bool As Boolean
+        Dim vEditMode As String
+        Dim vVAL As Boolean
 
         Try
             ' This is decided before saving because a successful save replaces pRelID. After that
             ' a new record would read as an update.
-            vItole = IIf(pRelID > 0, "更新", "新規登録")
+            vEditMode = IIf(pRelID > 0, "更新", "新規登録")
 
             '項目情報の取得
             txtDamy.Focus()    'EltTemplateの更新
@@ -193,8 +193,8 @@ Public Class frmRelationInp
                 If dbStr(vItem(i).Item("ITM_TYPE")) <> FTYPE.TBit Then
                     pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = eltList(0, i).Text
                 Else
-                    Bool = dbBoo(IIf(eltList(0, i).Value = 1, True, False))
-                    pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = Bool
+                    vVAL = dbBoo(IIf(eltList(0, i).Value = 1, True, False))
+                    pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = vVAL
                 End If
             Next
 
@@ -215,7 +215,7 @@ Public Class frmRelationInp
             '操作履歴への書き込み1.20
             vMID = GetMIDfromRID(pRelID)
             vMName = GetMNamefromMID(vMID)
-            vLogOP = "[" & Trim(vMID & " " & vMName) & "] 対応履歴情報を" & vItole & " (対応履歴 " & pRelID & ")"
+            vLogOP = "[" & Trim(vMID & " " & vMName) & "] 対応履歴情報を" & vEditMode & " (対応履歴 " & pRelID & ")"
             SetOPLog(LOGTYPE.EDIT, vLogOP, vMID, pRelID)
 
             ' A new record gets its first lock after its first save; a record that already holds
@@ -246,7 +246,7 @@ Public Class frmRelationInp
         Dim i As Integer
         Dim vItem() As clsItemInfo = Nothing
         Dim vMsg As String
-        Dim Bool As Boolean
+        Dim vVAL As Boolean
 
         Try
             '項目情報の取得
@@ -257,8 +257,8 @@ Public Class frmRelationInp
                 If dbStr(vItem(i).Item("ITM_TYPE")) <> FTYPE.TBit Then
                     pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = eltList(0, i).Text
                 Else
-                    Bool = dbBoo(IIf(eltList(0, i).Value = 1, True, False))
-                    pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = Bool
+                    vVAL = dbBoo(IIf(eltList(0, i).Value = 1, True, False))
+                    pMainRelationInfo.Item(dbStr(vItem(i).Item("ITM_FIELD"))) = vVAL
                 End If
             Next
 
@@ -298,12 +298,12 @@ Public Class frmRelationInp
         Dim vLogOP As String
         Dim vMID As Integer
         Dim vMName As String
-        Dim vMDl As New frmWait
+        Dim vWait As New frmWait
         '元ファイル名	template\wbcard.xls　　シート名	対応履歴
         vSheet = eltList
         vMaxRows = vSheet.Rows.Count
         Try
-            vMDl.ShowMsg(False)
+            vWait.ShowMsg(False)
 
             'テンプレートファイルを開く
             Dim vBookName As String
@@ -339,10 +339,10 @@ Public Class frmRelationInp
         Catch ex As Exception
             MsgBox("エクセルファイルの出力に失敗しました。" & ex.Message, MsgBoxStyle.Exclamation, "ワイドベース")
         Finally
-            If vMDl.Visible = True Then
-                vMDl.Close()
+            If vWait.Visible = True Then
+                vWait.Close()
             End If
-            vMDl = Nothing
+            vWait = Nothing
         End Try
     End Sub
 
@@ -524,7 +524,7 @@ Public Class frmRelationInp
     Private Sub eltList_RowHeightChanged(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ResizedEventArgs) Handles eltList.RowHeightChanged
         Dim vSRow As Integer
         Dim i As Integer
-        Dim vV As Integer
+        Dim vHeight As Integer
         Dim vItem() As clsItemInfo = Nothing
         Dim vField As String
 
@@ -538,8 +538,8 @@ Public Class frmRelationInp
             GetItemInfo(vItem, 1)
             For i = 0 To UBound(vItem)
                 vField = dbStr(vItem(i).Item("ITM_FIELD"))
-                vV = eltList.Rows(i).Height
-                SetItemHeight(vField, vV)
+                vHeight = eltList.Rows(i).Height
+                SetItemHeight(vField, vHeight)
             Next
 
         Catch ex As Exception
