@@ -56,7 +56,7 @@ Public Class frmRelationList
             modWDBFunc.GetItemInfo(pRIInfo, 1)
             modWDBFunc.ChangeItemNo(pRIInfo, pRLItem)
 
-            Dim ListAry As String
+            Dim ListStr As String
 
             tgRel.AddDispCol("主情報", "", ucTableGrid.FTYPE.TBtn, 60, "", False, 0, False) '詳細ボタンは最初に
 
@@ -69,11 +69,11 @@ Public Class frmRelationList
                     r.Opt1 = dbInt(pMIInfo(i)("ITM_OPTION1"))
                     r.Opt2 = IIf(dbStr(pMIInfo(i)("ITM_OPTION2")) = "k", True, False)
 
-                    ListAry = ""
+                    ListStr = ""
                     For LCnt = 1 To pMIInfo(i).ListCount
-                        ListAry = ListAry & IIf(ListAry = "", "", vbTab) & pMIInfo(i).pListItem(LCnt)
+                        ListStr = ListStr & IIf(ListStr = "", "", vbTab) & pMIInfo(i).pListItem(LCnt)
                     Next
-                    tgRel.AddDispCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), r.Width, ListAry, True, r.Opt1, r.Opt2)
+                    tgRel.AddDispCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), r.Width, ListStr, True, r.Opt1, r.Opt2)
 
                 Next
             End If
@@ -87,11 +87,11 @@ Public Class frmRelationList
                 r.Opt1 = dbInt(pRIInfo(i)("ITM_OPTION1"))
                 r.Opt2 = IIf(dbStr(pRIInfo(i)("ITM_OPTION2")) = "k", True, False)
 
-                ListAry = ""
+                ListStr = ""
                 For LCnt = 1 To pRIInfo(i).ListCount
-                    ListAry = ListAry & IIf(ListAry = "", "", vbTab) & pRIInfo(i).pListItem(LCnt)
+                    ListStr = ListStr & IIf(ListStr = "", "", vbTab) & pRIInfo(i).pListItem(LCnt)
                 Next
-                tgRel.AddDispCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), r.Width, ListAry, False, r.Opt1, r.Opt2)
+                tgRel.AddDispCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), r.Width, ListStr, False, r.Opt1, r.Opt2)
 
             Next
 
@@ -106,12 +106,12 @@ Public Class frmRelationList
                 r.Opt1 = dbInt(pItemInfo(i)("ITM_OPTION1"))
                 r.Opt2 = IIf(dbStr(pItemInfo(i)("ITM_OPTION2")) = "k", True, False)
 
-                ListAry = ""
+                ListStr = ""
                 For LCnt = 1 To pItemInfo(i).ListCount
-                    ListAry = ListAry & IIf(ListAry = "", "", vbTab) & pItemInfo(i).pListItem(LCnt)
+                    ListStr = ListStr & IIf(ListStr = "", "", vbTab) & pItemInfo(i).pListItem(LCnt)
                 Next
 
-                tgRel.AddFindCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), ListAry, r.Opt1, r.Opt2)
+                tgRel.AddFindCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), ListStr, r.Opt1, r.Opt2)
             Next
 
             pItemInfo = Nothing
@@ -124,12 +124,12 @@ Public Class frmRelationList
                 r.Opt2 = IIf(dbStr(pItemInfo(i)("ITM_OPTION2")) = "k", True, False)
 
 
-                ListAry = ""
+                ListStr = ""
                 For LCnt = 1 To pItemInfo(i).ListCount
-                    ListAry = ListAry & IIf(ListAry = "", "", vbTab) & pItemInfo(i).pListItem(LCnt)
+                    ListStr = ListStr & IIf(ListStr = "", "", vbTab) & pItemInfo(i).pListItem(LCnt)
                 Next
 
-                tgRel.AddFindCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), ListAry, r.Opt1, r.Opt2)
+                tgRel.AddFindCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), ListStr, r.Opt1, r.Opt2)
             Next
 
             tgRel.SetIni()
@@ -346,7 +346,7 @@ Public Class frmRelationList
     Private Sub MI_RDEL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_RDEL.Click
         Dim frm As New frmWait
         Dim DCmd As OleDbCommand = Nothing
-        Dim rows() As Integer = Nothing
+        Dim ID() As Integer = Nothing
 
         Try
             Dim i As Integer
@@ -369,11 +369,11 @@ Public Class frmRelationList
 
             frm.ShowMsg(False)
 
-            modWDBFunc.GetSelectID(tgRel, rows)
+            modWDBFunc.GetSelectID(tgRel, ID)
 
-            For i = 1 To UBound(rows)
+            For i = 1 To UBound(ID)
                 sql = "DELETE FROM T_MainRelationInfo"
-                sql = sql & " WHERE R_ID = " & rows(i)
+                sql = sql & " WHERE R_ID = " & ID(i)
                 DCmd = gDB.DB.CreateCommand
                 DCmd.CommandText = sql
                 DCmd.ExecuteNonQuery()
