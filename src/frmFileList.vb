@@ -8,7 +8,7 @@ Public Class frmFileList
             Dim i As Integer
             Dim LCnt As Integer
             Dim r As modDefine.DITEM
-            Dim ListAry As String
+            Dim ListStr As String
 
             tgFile.pDB = gDB.DB
             tgFile.TableName = "V_MainFileInfo"
@@ -39,12 +39,12 @@ Public Class frmFileList
                     r.Opt1 = dbInt(pMIInfo(i)("ITM_OPTION1"))
                     r.Opt2 = IIf(dbStr(pMIInfo(i)("ITM_OPTION2")) = "k", True, False)
 
-                    ListAry = ""
+                    ListStr = ""
                     For LCnt = 1 To pMIInfo(i).ListCount
-                        ListAry = ListAry & IIf(ListAry = "", "", vbTab) & pMIInfo(i).pListItem(LCnt)
+                        ListStr = ListStr & IIf(ListStr = "", "", vbTab) & pMIInfo(i).pListItem(LCnt)
                     Next
-                    tgFile.AddDispCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), r.Width, ListAry, True, r.Opt1, r.Opt2)
-                    tgFile.AddFindCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), ListAry, r.Opt1, r.Opt2)
+                    tgFile.AddDispCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), r.Width, ListStr, True, r.Opt1, r.Opt2)
+                    tgFile.AddFindCol(r.FieldName, r.DispName, CType(r.Type, ucTableGrid.FTYPE), ListStr, r.Opt1, r.Opt2)
                 Next
             End If
 
