@@ -76,8 +76,8 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            Dim RegKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\JalviRel")
-            RegKey.SetValue("LastIBSFile", sPath)
+            Dim RegKey As RegistryKey = Registry.CurrentUser.CreateSubKey(REGPATH)
+            RegKey.SetValue(REG_IBSFILE, sPath)
             RegKey.Close()
 
             '現在開いているファイルのパス
