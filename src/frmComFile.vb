@@ -51,7 +51,7 @@ Public Class frmComFile
     '''  フォームを閉じる
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub frmMainInp_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmComFile_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
 
             ' フォームの高さと幅を保存
@@ -66,7 +66,7 @@ Public Class frmComFile
     ''' <summary> 
     '''   画面読込時処理 
     ''' </summary> 
-    Private Sub frmMainInp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmComFile_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             pLoadFlg = True
 
@@ -92,7 +92,7 @@ Public Class frmComFile
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmComFile_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Load sets pLoadFlg, so the file list is filled and switched to detail view only on the
         ' first Shown after a Load. The Finally clears the flag even when loading fails, so a
         ' failed load is not retried.

@@ -488,7 +488,7 @@ Public Class frmGroupInp
         End Try
     End Sub
     '
-    Private Sub frmRelationInp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGroupInp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim sh As ShortCut
         Try
             'CTRL+エンターで改行するEnterキーで下に移動する

@@ -657,7 +657,7 @@ Public Class frmMainInp
     End Sub
 #End Region
 
-    Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmMainInp_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
             If pLoadFlg Then
                 pLoadFlg = False

@@ -198,7 +198,7 @@ Public Class frmOutputExcel
 
     End Function
 
-    Private Sub frmDBconf_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmOutputExcel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
             SetDisp()
@@ -208,7 +208,7 @@ Public Class frmOutputExcel
 
     End Sub
 
-    Private Sub frmDBconf_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmOutputExcel_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
         Try
             ' Moves made with the up and down buttons are saved here when the form closes.

@@ -399,7 +399,7 @@ Public Class frmRelationList
 
     End Sub
 
-    Private Sub MI_ExcelMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbPrint.Click
+    Private Sub tsbPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbPrint.Click
         Try
             Dim mes As String = ""
             Dim tmpfile As String = modComFunc.AddBS(System.Windows.Forms.Application.StartupPath) & "template\wblist.xls"

@@ -121,7 +121,7 @@ Public Class frmSaveView
         End Try
     End Sub
 
-    Private Sub frmFindSave_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmSaveView_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
             txtSName.Focus()
             txtSName.SelectAll()

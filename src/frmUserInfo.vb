@@ -102,7 +102,7 @@ Public Class frmUserInfo
 
 
 
-    Private Sub btnLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
         Dim WG As New cDbDataCom("T_USER", New String() {"U_ID"})
 
