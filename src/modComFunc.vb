@@ -196,16 +196,16 @@ Module modComFunc
 
     '2006/08/22 ADD ｻﾎﾟｰﾄｾﾝﾀｰ
     'ファイルに関連付けられたアイコンを抽出
-    Public Function GetAppIcon(ByVal Extract As String) As Drawing.Image
+    Public Function GetAppIcon(ByVal Ext As String) As Drawing.Image
         Try
-            If Extract = "" Then Extract = "damy"
+            If Ext = "" Then Ext = "damy"
             Dim oIcon As Drawing.Icon
             Dim NNam As String
             Dim FPat As String
             Dim FNam As String = IO.Path.GetTempFileName()
             FPat = IO.Path.GetDirectoryName(FNam)
             'フルパスにするには一旦ファイル操作をする必要あり
-            NNam = IO.Path.GetFileNameWithoutExtension(FNam) & "." & Extract
+            NNam = IO.Path.GetFileNameWithoutExtension(FNam) & "." & Ext
             My.Computer.FileSystem.RenameFile(FNam, NNam)
             FNam = FPat & "\" & NNam
             oIcon = Drawing.Icon.ExtractAssociatedIcon(FNam)

@@ -1283,8 +1283,8 @@ Module modWDBFunc
             SRow = tg.SelectedRow
 
             '選択があればIDを取得
-            For i As Long = (1) To (UBound(SRow))
-                ReDim Preserve ArrID(CInt(i))
+            For i As Integer = 1 To UBound(SRow)
+                ReDim Preserve ArrID(i)
                 ' The ID is read from column 0 of the grid. SelectedRow is indexed from 1, and
                 ' ArrID follows the same convention, with slot 0 left at 0. Val turns non-numeric
                 ' text into 0.
