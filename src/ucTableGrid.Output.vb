@@ -295,7 +295,7 @@ Partial Public Class ucTableGrid
 
             Dim c As Integer = 0
             ' Index 0 is never filled; entries start at 1, matching the loop further down.
-            Dim Undo_2(0) As UNDODATA
+            Dim LongDat(0) As UNDODATA
             Dim dat2
             ' The whole block is built in memory and written in one Range assignment below.
             ReDim dat2(MaxRow - 1, DispItemCount - 1)
@@ -337,14 +337,14 @@ Partial Public Class ucTableGrid
 
                     w2 = CStr(dat2(j, i) & "")
                     ' Values longer than 800 characters are blanked in the bulk array and kept in
-                    ' Undo_2 to be written cell by cell afterwards.
+                    ' LongDat to be written cell by cell afterwards.
                     If Len(w2) > 800 Then
-                        c = UBound(Undo_2) + 1
-                        ReDim Preserve Undo_2(c)
-                        Undo_2(c).Value = CStr(dat2(j, i) & "")
+                        c = UBound(LongDat) + 1
+                        ReDim Preserve LongDat(c)
+                        LongDat(c).Value = CStr(dat2(j, i) & "")
                         ' Row 1 is the header, so data row j sits on sheet row j + 2.
-                        Undo_2(c).R = j + 2
-                        Undo_2(c).C = i + 1
+                        LongDat(c).R = j + 2
+                        LongDat(c).C = i + 1
 
                         dat2(j, i) = ""
                     End If
@@ -361,9 +361,9 @@ Partial Public Class ucTableGrid
 
             sheet.Range(sheet.Cells(2, 1), sheet.Cells(MaxRow + 1, DispItemCount)) = dat2
 
-            ' Loop starts at 1 because Undo_2(0) is unused.
-            For i = 1 To UBound(Undo_2)
-                sheet.Cells(Undo_2(i).R, Undo_2(i).C).Value = Undo_2(i).Value
+            ' Loop starts at 1 because LongDat(0) is unused.
+            For i = 1 To UBound(LongDat)
+                sheet.Cells(LongDat(i).R, LongDat(i).C).Value = LongDat(i).Value
             Next i
 
 
