@@ -39,7 +39,7 @@ Namespace GrapeCity.Win.ElTabelle.Editors
         End Sub
     End Class
 
-    ''' <summary>Shows numbers in its DisplayFormat pattern; typed text that is not a number leaves the cell empty.</summary>
+    ''' <summary>Shows numbers in its DisplayFormat pattern; typed text that is not a number is refused.</summary>
     Public Class NumberEditor
         Inherits EditorBase
         Public Format, DisplayFormat As NumberFormat

@@ -74,6 +74,8 @@ Namespace GrapeCity.Win.ElTabelle
                 Return Rows.L.Count
             End Get
             Set(n As Integer)
+                ' The DataGridView lets its rows go first: a row it repaints meanwhile must still be held.
+                If n < MyBase.RowCount Then MyBase.RowCount = n
                 If n < Rows.L.Count Then Rows.L.RemoveRange(n, Rows.L.Count - n)
                 Rows.L.AddRange(New Row(n - Rows.L.Count - 1) {})
                 SyncRows()
@@ -328,7 +330,8 @@ Namespace GrapeCity.Win.ElTabelle
         End Property
 
         ''' <summary>Whole selected rows come as row blocks; otherwise the selected cells (or the
-        ''' active cell) as one cell block. SelectedRows gives only row blocks.</summary>
+        ''' active cell) as one cell block; a sheet with no rows has no block (Nothing). SelectedRows
+        ''' gives only row blocks.</summary>
         Public Function GetBlocks(t As BlocksType) As Range()
             Dim l As New List(Of Range)
             Dim sel As New List(Of Integer)
@@ -344,6 +347,7 @@ Namespace GrapeCity.Win.ElTabelle
                 End If
             Next
             If l.Count > 0 OrElse t = BlocksType.SelectedRows Then Return l.ToArray
+            If MaxRows = 0 Then Return Nothing
             Dim a As Position = ActivePosition
             Dim rg As New Range(a.Column, a.Row, a.Column, a.Row)
             Dim first As Boolean = True
@@ -392,8 +396,10 @@ Namespace GrapeCity.Win.ElTabelle
         End Sub
 
         ' The edited text becomes the cell's value; in VirtualMode it is held only until LeaveEdit has run.
+        ' Text that the cell's editor cannot read leaves the value as it was (empty text empties it).
         Protected Overrides Sub OnCellValuePushed(e As DataGridViewCellValueEventArgs)
             Dim v As Object = Parse(e.ColumnIndex, e.RowIndex, e.Value & "")
+            If v Is Nothing AndAlso e.Value & "" <> "" Then Return
             If VirtualMode Then
                 pendPos = New Position(e.ColumnIndex, e.RowIndex) : pend = v : pendOn = True
             Else
@@ -556,6 +562,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Case Keys.Control Or Keys.C : DoClip(ClippingAction.Copy)
                 Case Keys.Control Or Keys.V : DoClip(ClippingAction.Paste)
                 Case Keys.Delete
+                    If MaxRows = 0 Then Exit Select
                     Dim b As Range = GetBlocks(BlocksType.Selection)(0)
                     For r As Integer = b.TopRow To b.BottomRow
                         For c As Integer = b.LeftColumn To b.RightColumn
@@ -575,7 +582,7 @@ Namespace GrapeCity.Win.ElTabelle
         ' or such text, its rows ending in CRLF or LF, is pasted from the active cell on (never past
         ' the last row or column).
         Private Sub DoClip(a As ClippingAction)
-            If Not AllowClipboard Then Return
+            If Not AllowClipboard OrElse MaxRows = 0 Then Return
             Dim e As New ClippingDataEventArgs(a, False)
             RaiseEvent ClippingData(Me, e)
             If e.Cancel Then Return

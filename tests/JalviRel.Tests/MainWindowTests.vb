@@ -143,6 +143,21 @@ Public Class MainWindowTests
         Assert.Equal("", tg(0))
         Assert.Equal(4, tg.MaxRow)
 
+        ' Enter in the search pane searches, though the list then loses the selected cells and its scroll bar
+        For i As Integer = 1 To 30
+            Run("INSERT INTO T_MainInfo (M_NAME) VALUES ('x')")
+        Next
+        frm.tsbUpdate.PerformClick()
+        tg.elsList.ActivePosition = New Position(2, tg.MaxRow - 1)
+        For Each r As DataGridViewRow In DirectCast(tg.elsList, DataGridView).Rows
+            r.Cells(2).Selected = True
+        Next
+        tg(0) = "M_NAME"
+        tg.AgrKind(0) = ucTableGrid.FAGREE.Part
+        tg.AgrWord(0) = "zzz"
+        Assert.Empty(Answering(Sub() CallPrivate(tg.elsFind, "OnKeyDown", New KeyEventArgs(Keys.Enter))))
+        Assert.Equal(0, tg.MaxRow)
+
         ' a field chosen, then the blank item picked in its place, empties the row without a message
         tg(0) = "M_NAME"
         Assert.Empty(Answering(
@@ -211,6 +226,17 @@ Public Class MainWindowTests
             End Sub)
         Assert.Equal(ASKDEL, msgs.Single())
         Assert.Equal(1, frm.tgRel.MaxRow)
+        Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainRelationInfo WHERE R_DATE = '2024/05/01'"))
+
+        ' a date typed in the list that is no date leaves the stored one
+        Assert.Empty(Answering(
+            Sub()
+                Enter(frm.tgRel, 0)
+                frm.tgRel.elsList.EditState = True
+                frm.tgRel.elsList.EditingControl.Text = "2024/13/45"
+                frm.tgRel.elsList.EditState = False
+            End Sub))
+        Assert.Equal("2024/05/01", frm.tgRel.elsList(2, 0).Text)
         Assert.Equal(1L, gDB.GetRecCount("SELECT * FROM T_MainRelationInfo WHERE R_DATE = '2024/05/01'"))
         frm.Close()
     End Sub

@@ -380,6 +380,17 @@ Public Class MenuTests
         Dim wb = Books(Sub() frm.MI_Atena.PerformClick()).Single()
         Assert.Equal({"鈴木" & vbLf & "すずき", "山田"}, {wb.ActiveSheet.Cells(0, 0).Text, wb.ActiveSheet.Cells(0, 1).Text})
         Assert.Equal("", wb.ActiveSheet.Cells(1, 0).Text)
+
+        ' an empty list has no record to lay out, and the keys that act on a selection do nothing there
+        Exec("DELETE FROM T_MainInfo")
+        frm.tsbUpdate.PerformClick()
+        Assert.Equal("出力するデータがありません。", Answering(
+            Sub()
+                frm.MI_Atena.PerformClick()
+                For Each k As Keys In {Keys.Delete, Keys.Control Or Keys.C, Keys.Control Or Keys.V}
+                    CallPrivate(frm.tgMain.elsList, "OnKeyDown", New KeyEventArgs(k))
+                Next
+            End Sub).Single())
         frm.Close()
     End Sub
 End Class
